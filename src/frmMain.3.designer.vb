@@ -1,0 +1,51 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents TimerUpdate As System.Windows.Forms.Timer
+    Friend WithEvents TrayIcon As System.Windows.Forms.NotifyIcon
+    Friend WithEvents ctxPL As System.Windows.Forms.ContextMenuStrip
+    Public WithEvents tsmRescan As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmRenamePL As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmAssociateWithFolder As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmChangeFolder As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxTray As System.Windows.Forms.ContextMenuStrip
+    Public WithEvents tsmyPlay As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsmShow As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmPlay As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmPlayNext As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmPause As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmExit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxFileList As System.Windows.Forms.ContextMenuStrip
+    Public WithEvents tsmAddTo As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmRemoveFromList As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmCopyFiles As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmMoveToJunk As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmDeleteFile As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsmSetFont As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsmQuit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxBookmarks As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents picProgBack As System.Windows.Forms.PictureBox
+    Public WithEvents tsmSetBookmark As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents tsmNextBookmark As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents tsmListBookmarks As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmLocateMissing As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditTrackDetailsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdPlay As System.Windows.Forms.Button
+    Friend WithEvents cmdNext As System.Windows.Forms.Button
+    Friend WithEvents cmdPlayPause As System.Windows.Forms.Button
+    Friend WithEvents cmdStop As System.Windows.Forms.Button
+    Friend WithEvents cmdPause As System.Windows.Forms.Button
+    Friend WithEvents cmdPrev As System.Windows.Forms.Button
+    Friend WithEvents cmdMinimise As System.Windows.Forms.Button
+    Friend WithEvents cmdShowList As System.Windows.Forms.Button
+    Friend WithEvents cmdSettings As System.Windows.Forms.Button
+End Class

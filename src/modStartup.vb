@@ -1,0 +1,21 @@
+Public Module modStartup
+
+    <STAThread()>
+    Public Sub Main()
+
+        ' Both calls must run before any window is created.
+        Try
+            Windows.Forms.Application.EnableVisualStyles()
+            Windows.Forms.Application.SetCompatibleTextRenderingDefault(False)
+        Catch ex As Exception
+
+        End Try
+
+        Try
+            Application.Run(New frmMain)
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+End Module
