@@ -1,5 +1,5 @@
-Imports LibSpacejock
-Imports LibSpacejockWin.Globals.modGlobals
+Imports LibLorbeto
+Imports LibLorbetoWin.Globals.modGlobals
 Imports System.Text
 Imports System.IO
 ''' <summary>

@@ -1,8 +1,8 @@
 Imports System.IO
 Imports System.Reflection
-Imports LibSpacejock
-Imports LibSpacejockWin
-Imports LibSpacejockWin.Globals
+Imports LibLorbeto
+Imports LibLorbetoWin
+Imports LibLorbetoWin.Globals
 
 ''' <summary>
 ''' Holds up to 100 numbered playlists. Each array has 101 slots (0 to 100), so index 100 is valid.

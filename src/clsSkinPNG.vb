@@ -1,9 +1,9 @@
 Imports System.Drawing
 Imports System.IO
 Imports System.Reflection
-Imports LibSpacejock
-Imports LibSpacejockWin.Globals
-Imports LibSpacejockWin.App
+Imports LibLorbeto
+Imports LibLorbetoWin.Globals
+Imports LibLorbetoWin.App
 
 Public Class clsSkinPNG
     ''' <summary>

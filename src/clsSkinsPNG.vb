@@ -1,8 +1,8 @@
 Imports System.Drawing
 Imports System.IO
-Imports LibSpacejock
-Imports LibSpacejockWin.Globals
-Imports LibSpacejockWin.App
+Imports LibLorbeto
+Imports LibLorbetoWin.Globals
+Imports LibLorbetoWin.App
 
 Public Class clsSkinsPNG
 

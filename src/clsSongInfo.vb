@@ -1,5 +1,5 @@
 Imports System.Reflection
-Imports LibSpacejockWin.Globals
+Imports LibLorbetoWin.Globals
 
 Public Class clsSongInfo
     Public ModDate As Date

@@ -1,7 +1,7 @@
 Option Strict On
 Option Explicit On
-Imports LibSpacejock
-Imports LibSpacejockWin.Globals
+Imports LibLorbeto
+Imports LibLorbetoWin.Globals
 Friend Class frmBookmarks
     Public Event ChangedBookmark(ByVal NewLocation As Double)
     

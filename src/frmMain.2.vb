@@ -1,15 +1,15 @@
 Imports System.IO
 Imports System.Threading
-Imports LibSpacejockWin.Globals.modGlobals
+Imports LibLorbetoWin.Globals.modGlobals
 
 Partial Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents Updater As LibSpacejockWin.frmUpdater
-    Private WithEvents cProgress As LibSpacejockWin.clsProgress
-    Private WithEvents UITimer As System.Windows.Forms.Timer
-    Private WithEvents TimerPlayNext As System.Windows.Forms.Timer
-    Private WithEvents Player As WMPLib.WindowsMediaPlayer
+    Private WithEvents Updater As LibLorbetoWin.frmUpdater
+    Private WithEvents cProgress As New LibLorbetoWin.clsProgress
+    Private WithEvents UITimer As New System.Windows.Forms.Timer
+    Private WithEvents TimerPlayNext As New System.Windows.Forms.Timer
+    Private WithEvents Player As New WMPLib.WindowsMediaPlayer
     Private WithEvents Mini As frmMini
     Private WithEvents fSettings As frmSettings
     Private WithEvents fBM As frmBookmarks
@@ -168,7 +168,7 @@ Partial Class frmMain
                 ' not set for this key.
                 Case Keys.A
                     'select all
-                    For Each row As LibSpacejockControls.CustomControls.clsRow In ListTracksNew
+                    For Each row As LibLorbetoControls.CustomControls.clsRow In ListTracksNew
                         row.Selected = True
                     Next
                     Me.ListTracksNew.DrawGrid()
@@ -191,7 +191,7 @@ Partial Class frmMain
     End Sub
 
     Private Sub imgAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles imgAbout.Click
-        Dim f As New LibSpacejockWin.frmAbout
+        Dim f As New LibLorbetoWin.frmAbout
         f.Show()
     End Sub
 

@@ -8,9 +8,6 @@ Imports LibLorbetoWin
 Partial Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private ReadOnly Property Player As WMPLib.WindowsMediaPlayer
-
-    Private Property EditingPL As Integer
     Private Sub frmMain_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         Dim sW As frmSplash

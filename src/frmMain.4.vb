@@ -1,8 +1,8 @@
 Option Explicit On
 
-Imports LibSpacejock
-Imports LibSpacejockWin
-Imports LibSpacejockWin.Globals
+Imports LibLorbeto
+Imports LibLorbetoWin
+Imports LibLorbetoWin.Globals
 
 Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form
@@ -298,15 +298,15 @@ Partial Friend Class frmMain
                 End If
                 If DoLoad Then
                     Filename = FileWithFullPath(Filename)
-                    Dim row As New LibSpacejockControls.CustomControls.clsRow()
+                    Dim row As New LibLorbetoControls.CustomControls.clsRow()
                     ' The row shows only the file name, while Key and Tag hold the full path that
                     ' GetTrackFilename returns for playback.
                     row.Text = (cFile.FileOnly(Filename))
                     row.Key = (Filename)
                     row.Tag = (Filename)
                     ' Two empty cells are added so every row has the same number of columns.
-                    row.Cells.Add(New LibSpacejockControls.CustomControls.clsCell(), "", Nothing, Nothing)
-                    row.Cells.Add(New LibSpacejockControls.CustomControls.clsCell(), "", Nothing, Nothing)
+                    row.Cells.Add(New LibLorbetoControls.CustomControls.clsCell(), "", Nothing, Nothing)
+                    row.Cells.Add(New LibLorbetoControls.CustomControls.clsCell(), "", Nothing, Nothing)
                     row.Selected = False
                     ListTracksNew.AddRow(row)
                 End If
@@ -377,23 +377,23 @@ Partial Friend Class frmMain
         ' Focus and the top visible row are saved before the rows are cleared and restored
         ' afterwards, so the list does not jump back to the top.
         ListNew.StoreFocused()
-        Dim TopItem As LibSpacejockControls.CustomControls.clsRow = Nothing
+        Dim TopItem As LibLorbetoControls.CustomControls.clsRow = Nothing
         If Not (ListNew.TopItem Is Nothing) Then TopItem = ListNew.TopItem
         ListNew.ClearRows(False)
-        Dim row As LibSpacejockControls.CustomControls.clsRow
+        Dim row As LibLorbetoControls.CustomControls.clsRow
         For Each p As clsPlaylist In cPlaylists
             ' Each playlist has its own Try, so one bad entry does not stop the rest from being
             ' listed.
             Try
-                row = New LibSpacejockControls.CustomControls.clsRow()
+                row = New LibLorbetoControls.CustomControls.clsRow()
                 row.Key = (p.ID.ToString)
                 row.Tag = (p.ID.ToString)
                 row.AddCell(p.Title)
                 ' An empty playlist shows "-" instead of 0.
                 If p.Count = 0 Then
-                    row.AddCell("-", LibSpacejockControls.CustomControls.modGridGlobals.CellAlignment.Center)
+                    row.AddCell("-", LibLorbetoControls.CustomControls.modGridGlobals.CellAlignment.Center)
                 Else
-                    row.AddCell(p.Count.ToString, LibSpacejockControls.CustomControls.modGridGlobals.CellAlignment.Center)
+                    row.AddCell(p.Count.ToString, LibLorbetoControls.CustomControls.modGridGlobals.CellAlignment.Center)
                 End If
                 ' Virtual playlists are drawn in a text colour shifted by 15. Other rows are reset
                 ' to the default colour.

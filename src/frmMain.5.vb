@@ -2,18 +2,18 @@ Option Strict Off
 Option Explicit On
 
 Imports System.IO
-Imports LibSpacejock.SJFile.clsFile
-Imports LibSpacejock.clsText
-Imports LibSpacejock.clsNum
-Imports LibSpacejock.clsConvert
-Imports LibSpacejock.clsBrowser
-Imports LibSpacejock.clsDelay
-Imports LibSpacejockControls.CustomControls
-Imports LibSpacejockWin.Globals.modGlobals
-Imports LibSpacejockWin.cSubs
-Imports LibSpacejock
-Imports LibSpacejock.cColours
-Imports LibSpacejock.cColours.modColours
+Imports LibLorbeto.SJFile.clsFile
+Imports LibLorbeto.clsText
+Imports LibLorbeto.clsNum
+Imports LibLorbeto.clsConvert
+Imports LibLorbeto.clsBrowser
+Imports LibLorbeto.clsDelay
+Imports LibLorbetoControls.CustomControls
+Imports LibLorbetoWin.Globals.modGlobals
+Imports LibLorbetoWin.cSubs
+Imports LibLorbeto
+Imports LibLorbeto.cColours
+Imports LibLorbeto.cColours.modColours
 Imports WMPLib
 
 Partial Friend Class frmMain

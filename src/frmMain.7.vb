@@ -1,12 +1,10 @@
 Imports System.IO
-Imports LibSpacejock
-Imports LibSpacejockWin.Globals
+Imports LibLorbeto
+Imports LibLorbetoWin.Globals
 
 Partial Class frmMain
     Inherits System.Windows.Forms.Form
 
-
-    Private Property EditingPL As Integer
 
     ''' <summary>
     ''' Returns the focused item, not the selection, of the ListView the context menu opened on. On
@@ -34,14 +32,14 @@ L0:
     End Function
 
     Private Sub tsmRenameFromInfo_Click(sender As Object, e As EventArgs) Handles tsmRenameFromInfo.Click
-        For Each R As LibSpacejockControls.CustomControls.clsRow In ListTracksNew.SelectedItems
+        For Each R As LibLorbetoControls.CustomControls.clsRow In ListTracksNew.SelectedItems
             RenameFromInfo(R, eRenameMode.ArtistTitle, False)
         Next
         ListTracksNew.RedrawBody()
         RescanFixedFolders()
     End Sub
 
-    Private Sub RenameFromInfo(R As LibSpacejockControls.CustomControls.clsRow, RenameMode As eRenameMode, WithRedraw As Boolean)
+    Private Sub RenameFromInfo(R As LibLorbetoControls.CustomControls.clsRow, RenameMode As eRenameMode, WithRedraw As Boolean)
 
         Dim iCopy As Integer = 0
         Dim NewFile As String = ""
@@ -152,7 +150,7 @@ L0:
 
     Private Sub RenameUsingArtistAlbumTrackTitleToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RenameUsingArtistAlbumTrackTitleToolStripMenuItem.Click
 
-        For Each R As LibSpacejockControls.CustomControls.clsRow In ListTracksNew.SelectedRows
+        For Each R As LibLorbetoControls.CustomControls.clsRow In ListTracksNew.SelectedRows
             RenameFromInfo(R, eRenameMode.ArtistAlbumTrackTitle, False)
         Next
         ListTracksNew.RedrawBody()
@@ -164,7 +162,7 @@ L0:
 
     Private Sub RenameUsingAlbumTrackArtistTitleToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RenameUsingAlbumTrackArtistTitleToolStripMenuItem.Click
 
-        For Each R As LibSpacejockControls.CustomControls.clsRow In ListTracksNew.SelectedRows
+        For Each R As LibLorbetoControls.CustomControls.clsRow In ListTracksNew.SelectedRows
             RenameFromInfo(R, eRenameMode.AlbumTrackArtistTitle, False)
         Next
         ListTracksNew.RedrawBody()
@@ -555,7 +553,7 @@ L0:
         If ListNew.SelectedItems.Count = 0 Then Exit Sub
         ' Only the playlist entries are removed, by row Key. Music files stay on disk.
         If MsgBox("Are you sure you want to remove the selected playlist(s)? " & "(Will not delete files)", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
-        For Each strID As LibSpacejockControls.CustomControls.clsRow In ListNew.SelectedItems
+        For Each strID As LibLorbetoControls.CustomControls.clsRow In ListNew.SelectedItems
             cPlaylists.RemovePL(strID.Key)
 
         Next

@@ -1,20 +1,20 @@
 Imports System.Threading
 Imports System.IO.Directory
 Imports System.IO
-Imports LibSpacejock
-Imports LibSpacejockControls.CustomControls
-Imports LibSpacejockWin.Globals.modGlobals
-Imports LibSpacejockWin.Output.modMsg
-Imports LibSpacejockWin.Screen.modForm
-Imports LibSpacejockWin.FileOps.modFileOps
-Imports LibSpacejock.Compress.modZip
-Imports LibSpacejock.Integers.modInt
-Imports LibSpacejock.Strings.modString
-Imports LibSpacejock.SJFile.modFile
-Imports LibSpacejock.Number.modNumber
-Imports LibSpacejock.Reflections.modReflection
-Imports LibSpacejock.clsSort
-Imports LibSpacejock.cColours.modColours
+Imports LibLorbeto
+Imports LibLorbetoControls.CustomControls
+Imports LibLorbetoWin.Globals.modGlobals
+Imports LibLorbetoWin.Output.modMsg
+Imports LibLorbetoWin.Screen.modForm
+Imports LibLorbetoWin.FileOps.modFileOps
+Imports LibLorbeto.Compress.modZip
+Imports LibLorbeto.Integers.modInt
+Imports LibLorbeto.Strings.modString
+Imports LibLorbeto.SJFile.modFile
+Imports LibLorbeto.Number.modNumber
+Imports LibLorbeto.Reflections.modReflection
+Imports LibLorbeto.clsSort
+Imports LibLorbeto.cColours.modColours
 Imports yPlay2.frmMain.eSettingsSection
 
 Partial Friend Class frmMain

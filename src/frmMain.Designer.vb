@@ -30,18 +30,13 @@ Partial Class frmMain
     Public WithEvents lblFilter As Label
     Public WithEvents imgAbout As PictureBox
 
-    Private Property cProgress As New LibSpacejockWin.clsProgress
-    Private Property UITimer As New Timer
-    Private Property TimerPlayNext As New Timer
-
     Private PrevListCount As Integer = 0
     Private PrevSelCount As Integer = 0
     Private InBlink As Boolean = False
     Private BlinkCount As Integer = 0
 
-    Private ReadOnly Property Player As New WMPLib.WindowsMediaPlayer
     Private GetInfoPlayer As New WMPLib.WindowsMediaPlayer
-    Private cDD As New LibSpacejockControls.CustomControls.clsDragDrop
+    Private cDD As New LibLorbetoControls.CustomControls.clsDragDrop
     Private PlayNextTrack As Boolean = False
     Private ReadyToPlay As Boolean = False
     Private PlayButtons As New Collection
@@ -52,8 +47,8 @@ Partial Class frmMain
     Private FadeOutSeconds As Double = 0
     Private CurrentFile As String = ""
     Private cCache As New clsCache
-    Private AllFilesCol As New LibSpacejock.clsCollection(Of String)
-    Private FilesCol As New LibSpacejock.clsCollection(Of String)
+    Private AllFilesCol As New LibLorbeto.clsCollection(Of String)
+    Private FilesCol As New LibLorbeto.clsCollection(Of String)
     Private FilterString As String = ""
     Private cPlaylists As New clsPlaylists
     Private CustomPL As New clsPlaylist

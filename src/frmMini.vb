@@ -1,8 +1,8 @@
 Imports System.Drawing.Drawing2D
-Imports LibSpacejockWin.Globals.modGlobals
+Imports LibLorbetoWin.Globals.modGlobals
 Friend Class frmMini
     Inherits System.Windows.Forms.Form
-    Private cFormsubs As New LibSpacejockWin.clsFormSubs
+    Private cFormsubs As New LibLorbetoWin.clsFormSubs
 
 
     Public Event NextTrack()

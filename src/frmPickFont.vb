@@ -1,8 +1,8 @@
 Option Strict Off
 Option Explicit On
 
-Imports LibSpacejockWin
-Imports LibSpacejockWin.Globals
+Imports LibLorbetoWin
+Imports LibLorbetoWin.Globals
 
 Friend Class frmPickFont
 	

@@ -1,8 +1,8 @@
 Imports System.Reflection
 Imports System.Windows.Forms
-Imports LibSpacejock
-Imports LibSpacejock.SJFile
-Imports LibSpacejockWin.Globals.modGlobals
+Imports LibLorbeto
+Imports LibLorbeto.SJFile
+Imports LibLorbetoWin.Globals.modGlobals
 
 Friend Class frmSettings
 

@@ -1,8 +1,8 @@
-Imports LibSpacejockWin.Globals
+Imports LibLorbetoWin.Globals
 
 Module modSubs
 
-    Public Sub RandomiseListview(Source As LibSpacejockControls.CustomControls.SJList, Optional CurrentFile As String = "")
+    Public Sub RandomiseListview(Source As LibLorbetoControls.CustomControls.SJList, Optional CurrentFile As String = "")
         Try
 
 
@@ -14,8 +14,8 @@ Module modSubs
             Dim rnds As Integer
             Dim lines As Integer
             Dim Order As New Collection
-            Dim sortList As LibSpacejockControls.CustomControls.clsRow()
-            Dim currentItem As LibSpacejockControls.CustomControls.clsRow
+            Dim sortList As LibLorbetoControls.CustomControls.clsRow()
+            Dim currentItem As LibLorbetoControls.CustomControls.clsRow
             ' Capture the current row before the list is cleared so that it can be put back at the
             ' top afterwards.
             If Source.Items.Contains(CurrentFile) Then
@@ -46,12 +46,12 @@ Module modSubs
             Source.ClearRows(False)
 
             'Add sorted items back into listview
-            For Each row As LibSpacejockControls.CustomControls.clsRow In sortList
+            For Each row As LibLorbetoControls.CustomControls.clsRow In sortList
                 Source.AddRow(row)
             Next
 
             If CurrentFile <> "" Then
-                Dim tmpItem As New LibSpacejockControls.CustomControls.clsRow
+                Dim tmpItem As New LibLorbetoControls.CustomControls.clsRow
                 If Source.Items.Contains(CurrentFile) Then
                     Call Source.Items.Remove(CurrentFile)
                 End If
@@ -76,7 +76,7 @@ Module modSubs
             ' Focus and scroll only when a row with this key is present. With no current file, the
             ' shuffled order is left unfocused.
             If Source.Items.ContainsKey(CurrentFile) Then
-                Dim currentRow As LibSpacejockControls.CustomControls.clsRow = Source.Items.ByKey(CurrentFile)
+                Dim currentRow As LibLorbetoControls.CustomControls.clsRow = Source.Items.ByKey(CurrentFile)
                 Call Source.FocusRow(currentRow, True)
                 Call Source.EnsureVisibleByKey(currentRow.Key)
 
@@ -201,7 +201,7 @@ L0:
     End Function
 
     Public Function ConvertV1Playlists(P1File As String) As Boolean
-        Dim stgs As New LibSpacejock.clsSettings
+        Dim stgs As New LibLorbeto.clsSettings
         Dim SettingsFile As String
         Dim P1 As clsPlayListsOld
 

@@ -1,0 +1,2 @@
+Friend Class clsListViewSort
+End Class
