@@ -373,7 +373,7 @@ Partial Class frmMain
         Dim iPL As Integer
         Dim row As LibLorbetoControls.CustomControls.clsRow
 
-        ' The menu item's Tag holds the index of the target playlist in cPlaylists.
+        ' The menu item's Tag holds the ID of the target playlist in cPlaylists.
         iPL = eventSender.tag
         For Each row In ListTracksNew.SelectedRows
             cPlaylists(iPL).AddFile(row.Tag)
@@ -383,6 +383,13 @@ Partial Class frmMain
         cPlaylists.Save()
         FillPlaylists()
 
+    End Sub
+
+    Private Sub tsmAddTo_DropDownOpening(sender As Object, e As EventArgs) Handles tsmAddTo.DropDownOpening
+        tsmAddTo.DropDownItems.Clear()
+        For Each PL As clsPlaylist In cPlaylists
+            tsmAddTo.DropDownItems.Add(PL.Title, Nothing, AddressOf mnuAddToPL_Click).Tag = PL.ID
+        Next
     End Sub
 
     Public Sub mnuListBookmarks_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tsmListBookmarks.Click

@@ -474,7 +474,7 @@ Partial Friend Class frmMain
             BusyMouse()
             FilesCol.Clear()
             Dim Filename As String
-            For Each Filename In t.Filenames
+            For Each Filename In t
                 Filename = FileWithFullPath(Filename)
                 If PrevFilename <> Filename Then
                     FilesCol.Add(Filename, "", Nothing, Nothing)

@@ -429,8 +429,8 @@ ErrHandler:
             ' Lines starting with "#" (M3U directives) and blank lines are skipped, so only track
             ' paths become rows.
             If Not Microsoft.VisualBasic.Left(SearchStrings.GetValue(Count), 1) = "#" And Not Trim(SearchStrings.GetValue(Count)) = "" Then
-                ' An entry with no backslash is treated as relative to the playlist's own folder.
-                If InStr(SearchStrings.GetValue(Count), "\") = 0 Then SearchStrings.SetValue(cFile.AddSlashIfMissing(cFile.PathOnly(M3UFile)) & SearchStrings.GetValue(Count), Count)
+                ' An entry with no separator is treated as relative to the playlist's own folder.
+                If InStr(SearchStrings.GetValue(Count), IO.Path.DirectorySeparatorChar) = 0 Then SearchStrings.SetValue(cFile.AddSlashIfMissing(cFile.PathOnly(M3UFile)) & SearchStrings.GetValue(Count), Count)
                 ' If the path still does not exist, its first folder is dropped and the rest is
                 ' joined onto MusicFolder. This lets playlists made under another music root
                 ' resolve.

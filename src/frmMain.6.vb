@@ -74,9 +74,9 @@ Partial Class frmMain
                     cPlaylists(PLID).IsVirtual = True
                     cPlaylists(PLID).VirtualFolder = NewFolder
                     ' The title is the second-to-last piece, so the path is expected to end in a
-                    ' backslash: "C:\Music\Jazz\" splits to {"C:","Music","Jazz",""} and gives
+                    ' separator: "C:\Music\Jazz\" splits to {"C:","Music","Jazz",""} and gives
                     ' "Jazz".
-                    Dim ss() As String = Split(NewFolder, "\")
+                    Dim ss() As String = Split(NewFolder, IO.Path.DirectorySeparatorChar)
                     cPlaylists(PLID).Title = ss(UBound(ss) - 1)
                     cPlaylists(PLID).Rescan()
                 End If
@@ -99,16 +99,16 @@ Partial Class frmMain
     End Sub
 
     Public Sub tsmChangeFolder_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tsmChangeFolder.Click
-        Dim sPL As String = ListNew.Items(EditingPL).Name
+        Dim sPL As String = ListNew.Items(CStr(EditingPL)).Name
         Dim NewFolder As String = Globals.cFileSel.GetPath(MusicFolder, "Locate your audio folder", True)
 
         If NewFolder <> "" Then
             tsmAssociateWithFolder.Checked = True
             cPlaylists(sPL).IsVirtual = True
             cPlaylists(sPL).VirtualFolder = NewFolder
-            ' Same rule as in tsmAssociateWithFolder: the path needs a trailing backslash for the
+            ' Same rule as in tsmAssociateWithFolder: the path needs a trailing separator for the
             ' folder name to be the second-to-last piece.
-            Dim ss() As String = Split(NewFolder, "\")
+            Dim ss() As String = Split(NewFolder, IO.Path.DirectorySeparatorChar)
             cPlaylists(sPL).Title = ss(UBound(ss) - 1)
             cPlaylists.Save()
             FillPlaylists()

@@ -471,6 +471,7 @@ L0:
     End Sub
 
     Private Sub cmdPlayPause_Click(sender As Object, e As EventArgs) Handles cmdPlayPause.Click
+        imgPlayP_Click(sender, e)
     End Sub
 
     Private Sub cmdStop_Click(sender As Object, e As EventArgs) Handles cmdStop.Click

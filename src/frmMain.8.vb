@@ -195,7 +195,7 @@ Partial Friend Class frmMain
             Dim Row As New clsRow()
 
             ThisList.DeselectAll(False)
-            If DraggingTracks = True Then
+            If DraggingTracks = False And DraggingPL = False Then
                 Try
 
                     If e.Data.GetDataPresent(DataFormats.FileDrop, False) = True Then
@@ -337,6 +337,8 @@ Partial Friend Class frmMain
         Else
             HandleRecordsDrop(sender, e, DragDropEffects.Copy, False)
         End If
+        DraggingTracks = False
+        DraggingPL = False
     End Sub
     Private Sub ListNew_DragDrop(sender As Object, e As DragEventArgs) Handles ListNew.DragDrop
         'Get a reference to the Listcontrol on the form
@@ -457,7 +459,16 @@ Partial Friend Class frmMain
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
         End Try
+        DraggingTracks = False
+        DraggingPL = False
+    End Sub
 
+    Private Sub List_QueryContinueDrag(sender As Object, e As QueryContinueDragEventArgs) Handles ListNew.QueryContinueDrag, ListTracksNew.QueryContinueDrag
+        ' A cancelled drag ends without a drop, so the flags are cleared here.
+        If e.Action = DragAction.Cancel Then
+            DraggingTracks = False
+            DraggingPL = False
+        End If
     End Sub
     Private Sub Mini_ChangedVolume(NewVolPercent As Integer) Handles Mini.ChangedVolume
         ' The bar is drawn first, and the player volume is then taken from the bar.
@@ -501,14 +512,14 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Private Sub Player_MediaError(pMediaObject As Object)
+    Private Sub Player_MediaError(pMediaObject As Object) Handles Player.MediaError
         ' The failing file is skipped so one unplayable track does not halt the playlist.
         Me.Text = "Cannot play this media file"
         StopPlaying()
         NextTrack()
     End Sub
 
-    Private Sub Player_PlayStateChange(NewState As Integer)
+    Private Sub Player_PlayStateChange(NewState As Integer) Handles Player.PlayStateChange
         SetTrayIcon()
         Select Case NewState
             Case WMPLib.WMPPlayState.wmppsStopped
@@ -549,7 +560,7 @@ Partial Friend Class frmMain
             Case WMPLib.WMPPlayState.wmppsLast
         End Select
     End Sub
-    Private Sub Player_PositionChange(oldPosition As Double, newPosition As Double)
+    Private Sub Player_PositionChange(oldPosition As Double, newPosition As Double) Handles Player.PositionChange
         ShowTime(newPosition, True)
     End Sub
     Private Sub Player_NewStream()
@@ -565,7 +576,7 @@ Partial Friend Class frmMain
     ''' The status text "Ready" is matched case-sensitively, while "media open" is matched in any
     ''' case.
     ''' </summary>
-    Private Sub Player_StatusChange()
+    Private Sub Player_StatusChange() Handles Player.StatusChange
         SetTrayIcon()
         If Player.status = "Ready" Then
             ReadyToPlay = True
@@ -608,7 +619,7 @@ Partial Friend Class frmMain
     Private Sub Player_PlaylistChange(Playlist As Object, change As WMPLib.WMPPlaylistChangeEventType)
 
     End Sub
-    Private Sub Player_EndOfStream(Result As Integer)
+    Private Sub Player_EndOfStream(Result As Integer) Handles Player.EndOfStream
         SetTrayIcon()
     End Sub
     Private Sub Player_CurrentMediaItemAvailable(bstrItemName As String)

@@ -17,14 +17,14 @@ Friend Class frmPickFont
         mvarItemName = ItemName
 
         ' Keys are the item name plus a suffix, such as "ListFontSize" for item "List".
-        FontSize = modGlobals.cSettings.sGet(ItemName & "FontSize", "10")
-        FontName = modGlobals.cSettings.sGet(ItemName & "FontName", "Segoe UI")
+        FontSize = Globals.cSettings.sGet(ItemName & "FontSize", "10")
+        FontName = Globals.cSettings.sGet(ItemName & "FontName", "Segoe UI")
 
         cmbFontSize.Text = FontSize
 
         ' If the saved name is not listed, nothing is selected and the name box stays empty.
         For i = 0 To cmbFontName.Items.Count - 1
-            If modGlobals.cText.StringsEqual(cmbFontName.Items.Item(i), FontName) Then
+            If Globals.cText.StringsEqual(cmbFontName.Items.Item(i), FontName) Then
                 cmbFontName.SelectedIndex = i
 
                 Exit For
@@ -60,7 +60,7 @@ Friend Class frmPickFont
 
         Me.Icon = frmMain.Icon
 
-        modGlobals.cLang.TranslateForm(Me)
+        Globals.cLang.TranslateForm(Me)
 
         Dim i As Integer
 
@@ -87,8 +87,8 @@ Friend Class frmPickFont
     End Sub
 
     Private Sub SaveCurrentFont()
-        modGlobals.cSettings.sSet(mvarItemName & "FontSize", cmbFontSize.Text)
-        modGlobals.cSettings.sSet(mvarItemName & "FontName", cmbFontName.Text)
+        Globals.cSettings.sSet(mvarItemName & "FontSize", cmbFontSize.Text)
+        Globals.cSettings.sSet(mvarItemName & "FontName", cmbFontName.Text)
     End Sub
 
     Private Sub frmPickFont_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load

@@ -278,7 +278,7 @@ L0:
                         End If
 
                     Next
-                    objPlaylists.Save()
+                    ConvertV1Playlists = objPlaylists.Save()
                 End If
             End If
         Catch ex As Exception
