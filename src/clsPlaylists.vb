@@ -339,9 +339,9 @@ Public Class clsPlaylists
         Dim intASF As Integer = 1
         Do
             blnOk = True
-            For i As Integer = intASF To colPL.Count
+            For i As Integer = 2 To colPL.Count
                 curPL = colPL.Item(i)
-                If curPL.SortOrder < prevSortOrder Then
+                If curPL.SortOrder < colPL.Item(i - 1).SortOrder Then
                     blnOk = False
                     colPL.Remove(i)
                     colPL.Add(curPL, curPL.ID, before:=i - 1)

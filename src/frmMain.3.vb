@@ -155,6 +155,7 @@ Partial Class frmMain
             End If
         End If
 
+        If cSkins.LoadSkins() Then SetSkin(cSettings.sGet("SelectedSkin", 1))
         NormalMouse()
         'Check for start folder
         sCur = ""
@@ -290,8 +291,8 @@ Partial Class frmMain
             Application.DoEvents()
         End If
 
-        ' A run that exits after playing never loads the music folder, cache, playlists or skins,
-        ' and never creates the updater.
+        ' A run that exits after playing never loads the music folder, cache or playlists, and
+        ' never creates the updater.
         If Not ExitAfterPlay Then
 
             If cSettings.sGet("MusicPath", "") = "" Then
@@ -325,7 +326,6 @@ Partial Class frmMain
             cLog.AddAction("Playlist file: " & cPlaylists.PlaylistFile)
 
             FillPlaylists()
-            If cSkins.LoadSkins() Then SetSkin(cSettings.sGet("SelectedSkin", 1))
             If sCur = "" Then
                 If cPlaylists.Count > 0 Then
                     sW.UpdateSplash("Filling Music List")

@@ -189,8 +189,9 @@ L0:
 
     Public Function FileWithFullPath(Filename As String) As String
 
-        ' A drive colon or a leading "\\" share prefix marks a path as already absolute.
-        If Filename.Contains(":") Or Filename.Contains("\\") Then
+        ' A drive colon or a leading separator (a "\\" share prefix or a root) marks a path as
+        ' already absolute.
+        If Filename.Contains(":") Or Filename.StartsWith(IO.Path.DirectorySeparatorChar) Then
             'Already has full path
             Return Filename
         Else
