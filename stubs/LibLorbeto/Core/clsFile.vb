@@ -144,13 +144,7 @@ Namespace LibLorbeto
             ''' Returns False and sets Text to "" when the file cannot be read.
             ''' </summary>
             Public Function ReadUnicodeForced(Filename As String, ByRef Text As String) As Boolean
-                Try
-                    Text = IO.File.ReadAllText(Filename, System.Text.Encoding.UTF8)
-                    Return True
-                Catch ex As Exception
-                    Text = ""
-                    Return False
-                End Try
+                Return LoadTextFile(Filename, Text, True)
             End Function
 
             Public Function ReadUnicodeForcedF(Filename As String) As String

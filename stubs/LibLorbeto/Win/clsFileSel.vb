@@ -111,11 +111,7 @@ Namespace LibLorbetoWin
         ''' Opens the address in the browser (under Mono through the desktop's opener, xdg-open).
         ''' </summary>
         Public Sub WebSiteVisit(Address As String)
-            If Environment.OSVersion.Platform = PlatformID.Unix Then
-                Process.Start("xdg-open", """" & Address & """")
-            Else
-                Process.Start(Address)
-            End If
+            cFile.RunFile(Address)
         End Sub
 
         Public Function GenVersionLink(ProgName As String, Beta As Boolean) As String
