@@ -135,9 +135,9 @@ Friend Class frmBookmarks
     Private Function TextToSeconds(Text_Renamed As String) As Double
         Dim Temp As Single
         Dim Result As Double
-        ' Five characters means "mm:ss", so "00:" is prefixed to stop TimeValue reading it as
-        ' hours; "01:30" gives 90 seconds.
-        If Len(Text_Renamed) = 5 Then
+        ' Up to five characters means "m:ss" or "mm:ss", so "00:" is prefixed to stop TimeValue
+        ' reading it as hours; "1:30" gives 90 seconds.
+        If Len(Text_Renamed) <= 5 Then
             Temp = CSng(TimeValue("00:" & Text_Renamed).ToOADate())
         Else
             Temp = CSng(TimeValue(Text_Renamed).ToOADate())

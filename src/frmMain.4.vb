@@ -576,8 +576,11 @@ Err_Renamed:
         cLog.LogEvent("Writing logs")
         Me.Hide()
         cDelay.DoEvents()
-        cPlaylists.Save()
-        cCache.Save()
+        ' A run that exits after playing never loaded them, so saving would empty the files.
+        If Not ExitAfterPlay Then
+            cPlaylists.Save()
+            cCache.Save()
+        End If
         cLog.WriteActionsToLog()
         ' The installer path is set only when the updater reports a downloaded file. It is started
         ' after everything is saved, and the two-second delay lets it start before End stops this
