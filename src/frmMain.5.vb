@@ -422,8 +422,8 @@ ErrHandler:
 
         BusyMouse()
 
-        ' Entries are split on CRLF only.
-        SearchStrings = Split(M3UContents, vbCrLf)
+        ' Entries are split on line ends, CRLF as written on Windows or LF as on Linux.
+        SearchStrings = Split(Replace(M3UContents, vbCrLf, vbLf), vbLf)
         Dim oRow3 As clsRow
         For Count = 0 To UBound(SearchStrings)
             ' Lines starting with "#" (M3U directives) and blank lines are skipped, so only track

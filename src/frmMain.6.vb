@@ -110,6 +110,7 @@ Partial Class frmMain
             ' folder name to be the second-to-last piece.
             Dim ss() As String = Split(NewFolder, IO.Path.DirectorySeparatorChar)
             cPlaylists(sPL).Title = ss(UBound(ss) - 1)
+            cPlaylists(sPL).Rescan()
             cPlaylists.Save()
             FillPlaylists()
             DisplayPLByID(EditingPL)
