@@ -124,7 +124,7 @@ Public Class frmEditTrack
     Private Sub AddItem(ByVal Key As String, ByVal UsingField As String)
         Dim P As String = Me.Media.getItemInfo(Key)
         If Not Me.ListView1.Items.ContainsKey(Key) Then
-            Dim LI As ListViewItem = Me.ListView1.Items.Add(Key, Key)
+            Dim LI As ListViewItem = Me.ListView1.Items.Add(Key, Key, -1)
             LI.SubItems.Add(P)
             LI.Tag = P
             If Me.Media.isReadOnlyItem(Key) Then
@@ -139,6 +139,7 @@ Public Class frmEditTrack
 
         If Not Me.ListView1.FocusedItem.ForeColor = Color.Gray Then
             Me.cmdSet.Enabled = True
+            Me.cmdClear.Enabled = True
         End If
 
         ' Undo is offered only while the shown value differs from the loaded one.

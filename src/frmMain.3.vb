@@ -94,7 +94,6 @@ Partial Class frmMain
             End If
         Next
         cLang.TranslateForm(Me)
-        DrawVolBar(100)
         cSettingsW.ReadWindowSettings("YP2Main", Me, True)
         listWidth = cSettings.sGet("PlaylistWidth", Me.Width * 0.25)
         ' Worked example: on an 800-pixel-wide form the default is 200. A saved width of 30 or 450

@@ -609,8 +609,7 @@ Partial Friend Class frmMain
             ' The flag is cleared before acting so that a later tick does not advance a second
             ' time for the same end of track.
             PlayNextTrack = False
-            SelectNextTrack()
-            StartPlaying()
+            NextTrack()
         End If
     End Sub
     Private Sub Player_SwitchedToControl()
