@@ -439,7 +439,7 @@ ErrHandler:
                 oRow3.FG = System.Drawing.SystemColors.ControlText
                 oRow3.Tag = SearchStrings.GetValue(Count)
                 oRow3.Text = cFile.FileOnly(SearchStrings.GetValue(Count))
-                oRow3.Tag = SearchStrings.GetValue(Count)
+                oRow3.Key = SearchStrings.GetValue(Count)
                 oRow3.Cells.Add(New clsCell(Format(cFile.FileModifiedDate(SearchStrings.GetValue(Count)), "yyyy-MM-dd")), "", Nothing, Nothing)
                 ' The size is bytes / 1024000 rounded to 2 places. For example, 5,120,000 bytes
                 ' shows as "5 mb" and 5,242,880 as "5.12 mb".

@@ -82,6 +82,8 @@ Friend Module TestEnv
     Friend Sub CloseMain(F As frmMain)
         Dim P As WMPLib.WindowsMediaPlayer = GetMember(F, "Player")
         P.controls.stop()
+        ' The player's Stopped event would show the tray icon again.
+        Pump(100)
         For Each T As Timer In {F.TimerPlayClicked, F.TimerUpdate, F.TimerFilter}
             T.Stop()
         Next

@@ -11,6 +11,8 @@ Public Module TestRunner
     Private Passed, Failed As Integer
 
     Public Function Main() As Integer
+        ' YPLAY2_DRIVE makes this process a user of the program instead (AppDriver.Drive).
+        If Environment.GetEnvironmentVariable("YPLAY2_DRIVE") <> "" Then Return AppDriver.Drive(Environment.GetEnvironmentVariable("YPLAY2_DRIVE"))
         Using Runner As AssemblyRunner = AssemblyRunner.WithoutAppDomain(GetType(TestRunner).Assembly.Location)
             Runner.OnTestPassed = Sub(Info) Threading.Interlocked.Increment(Passed)
             Runner.OnTestFailed = Sub(Info)

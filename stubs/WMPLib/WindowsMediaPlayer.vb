@@ -112,7 +112,7 @@ Namespace WMPLib
             Post(Sub() RaiseEvent PositionChange(OldPosition, NewPosition))
         End Sub
 
-        Private Sub Post(ByVal RaiseIt As Action)
+        Friend Sub Post(ByVal RaiseIt As Action)
             Pending.Enqueue(RaiseIt)
             Pump.Start()
         End Sub
@@ -184,13 +184,15 @@ Namespace WMPLib
         End Property
 
         ''' <summary>
-        ''' Does nothing while playing, or when the file could not be read.
+        ''' Does nothing while playing, or when the file could not be read. As with the real player,
+        ''' the state is Transitioning until the message loop runs, then Playing.
         ''' </summary>
         Public Sub play()
             If currentItem Is Nothing OrElse currentItem.Tags Is Nothing Then Exit Sub
             If Player.playState = WMPPlayState.wmppsPlaying Then Exit Sub
             Clock.Restart()
-            Player.SetState(WMPPlayState.wmppsPlaying)
+            Player.SetState(WMPPlayState.wmppsTransitioning)
+            Player.Post(Sub() If Player.playState = WMPPlayState.wmppsTransitioning Then Player.SetState(WMPPlayState.wmppsPlaying))
         End Sub
 
         Public Sub pause()
