@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Job 8, ratings, and job 10, the file operations of the track list's menu, each followed into
 ''' the files on disk, the track list and Playlist.xml.
@@ -63,11 +61,11 @@ Public Class FileOpTests
             Dim Copy As String = Path.Combine(Home, "Copy")
             Directory.CreateDirectory(Copy)
             Pick(F, "Renamed.wav", "03 Gamma.wav")
-            Dim StopTimer As New Timer With {.Interval = 1}
-            AddHandler StopTimer.Tick, Sub() If GetMember(F, "Copying") Then StopTimer.Stop() : F.tsmStopCopying.PerformClick()
-            StopTimer.Start()
+            Dim StopAtFirst As EventHandler = Sub() If F.Text.StartsWith("Copying 1 of") Then F.tsmStopCopying.PerformClick()
+            AddHandler F.TextChanged, StopAtFirst
             AnswerFileDialog(Copy)
             ContextClick(F, F.tsmCopyFiles)
+            RemoveHandler F.TextChanged, StopAtFirst
             Assert.Equal({"Renamed.wav"}, Directory.GetFiles(Copy).Select(Function(N) Path.GetFileName(N)))
             AnswerFileDialog(Copy)
             ContextClick(F, F.tsmCopyFiles)
@@ -175,25 +173,3 @@ Public Class FileOpTests
     End Sub
 
 End Class
-
-Friend Module FileDialogAnswers
-
-    ''' <summary>
-    ''' Answers the next file or folder dialog (under Mono a CommonDialog.DialogForm): a folder
-    ''' dialog is given FullPath as its SelectedPath, a file dialog gets it in its file name box;
-    ''' then OK or Save is clicked.
-    ''' </summary>
-    Friend Sub AnswerFileDialog(FullPath As String)
-        AnswerDialog("DialogForm", Sub(D)
-                                       Dim Owner As Object = GetMember(D, "owner")
-                                       If TypeOf Owner Is FolderBrowserDialog Then
-                                           CType(Owner, FolderBrowserDialog).SelectedPath = FullPath
-                                           ClickButton(D, "OK")
-                                       Else
-                                           CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Owner), ComboBox).Text = FullPath
-                                           ClickButton(D, "Save")
-                                       End If
-                                   End Sub)
-    End Sub
-
-End Module

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports LibLorbetoControls.CustomControls
 
 ''' <summary>
@@ -65,13 +64,13 @@ Public Class ListTests
         MakeTrack(Y, "Ya", "Why", "Al", 2)
         Dim F As frmMain = StartMain()
         Try
-            AnswerOpenFiles("""" & Y & """ """ & X & """")
+            AnswerFileDialog("""" & Y & """ """ & X & """", "Open")
             F.tsmOpenFile.PerformClick()
             Assert.Equal({"01 Alpha.wav", "02 Beta.wav", "03 Gamma.wav", "X Song.wav", "Y Song.wav"}, TrackFiles(F).Select(AddressOf IO.Path.GetFileName))
             Assert.Equal(MusicFile(Home, "01 Alpha.wav"), GetMember(F, "CurrentFile"))
             F.tsmClearList.PerformClick()
             Assert.Equal(0, F.ListTracksNew.Count)
-            AnswerOpenFiles(X)
+            AnswerFileDialog(X, "Open")
             F.tsmClearAndAdd.PerformClick()
             Assert.Equal({X}, TrackFiles(F))
 
@@ -123,100 +122,3 @@ End Class
 ''' <summary>
 ''' What a user does with the mouse and keys on the program's lists and dialogs under Mono.
 ''' </summary>
-Friend Module ListActions
-
-    Private Sub Invoke(Target As Object, Method As String, ParamArray Args As Object())
-        Target.GetType.GetMethod(Method, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Target, Args)
-    End Sub
-
-    ''' <summary>
-    ''' A point in the list's client area over the row at Index.
-    ''' </summary>
-    Friend Function RowPoint(List As SJList, Index As Integer) As Point
-        For Y As Integer = 0 To List.Height
-            If List.GetItemAt(5, Y) Is List.Items(Index) Then Return New Point(5, Y + 2)
-        Next
-        Throw New ArgumentException("row " & Index & " is not shown")
-    End Function
-
-    Friend Sub ClickRow(List As SJList, Index As Integer)
-        Dim P As Point = RowPoint(List, Index)
-        Invoke(List, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, P.X, P.Y, 0))
-        Invoke(List, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, P.X, P.Y, 0))
-        Pump(50)
-    End Sub
-
-    ''' <summary>
-    ''' Clicks a row and opens the list's context menu over it, as a right click does.
-    ''' </summary>
-    Friend Sub ShowMenu(List As SJList, Index As Integer)
-        ClickRow(List, Index)
-        List.ContextMenuStrip.Show(List, RowPoint(List, Index))
-    End Sub
-
-    Friend Sub ClickHeader(List As SJList, Column As Integer)
-        Dim Widths As Integer() = GetMember(List, "mColW")
-        Invoke(List, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, Widths.Take(Column).Sum + Widths(Column) \ 2, 2, 0))
-        Invoke(List, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
-    End Sub
-
-    ''' <summary>
-    ''' Drops Data on the list over row Index (a file manager's drop may land anywhere).
-    ''' </summary>
-    Friend Sub DropOn(List As SJList, Data As DataObject, Optional Index As Integer = 0)
-        Dim P As Point = If(List.Count > Index, List.PointToScreen(RowPoint(List, Index)), Point.Empty)
-        Invoke(List, "OnDragDrop", New DragEventArgs(Data, 0, P.X, P.Y, DragDropEffects.Copy Or DragDropEffects.Move, DragDropEffects.Copy))
-        Pump(200)
-    End Sub
-
-    ''' <summary>
-    ''' Drags the selected rows of Source as SJList starts a drag (its ItemDrag, then itself as
-    ''' the data) and drops them on row Index of Target.
-    ''' </summary>
-    Friend Sub DragRows(Source As SJList, Target As SJList, Index As Integer)
-        CType(GetMember(Source, "ItemDragEvent"), [Delegate]).DynamicInvoke(Source, EventArgs.Empty)
-        DropOn(Target, New DataObject(Source), Index)
-    End Sub
-
-    Friend Function TrackFiles(F As frmMain) As String()
-        Return F.ListTracksNew.Items.Cast(Of clsRow).Select(Function(R) R.Tag).ToArray
-    End Function
-
-    ''' <summary>
-    ''' Ctrl and a key on the form: Mono's keyboard state is told that Ctrl is held (the program
-    ''' asks Control.ModifierKeys), then the form's KeyDown is raised.
-    ''' </summary>
-    Friend Sub PressCtrl(F As Form, Key As Keys)
-        Dim Keyboard As Object = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-        Dim State As Byte() = GetMember(Keyboard, "key_state_table")
-        State(Keys.ControlKey) = &H80
-        Try
-            Invoke(F, "OnKeyDown", New KeyEventArgs(Keys.Control Or Key))
-        Finally
-            State(Keys.ControlKey) = 0
-        End Try
-        Pump(50)
-    End Sub
-
-    ''' <summary>
-    ''' Answers the next InputBox (under Mono a plain Form) with Text and OK.
-    ''' </summary>
-    Friend Sub AnswerInput(Text As String)
-        AnswerDialog("Form", Sub(D)
-                                 D.Controls.OfType(Of TextBox).First.Text = Text
-                                 ClickButton(D, "OK")
-                             End Sub)
-    End Sub
-
-    ''' <summary>
-    ''' Answers the next open dialog: its file name box gets Names (full paths, each quoted
-    ''' when there are several), then Open is clicked.
-    ''' </summary>
-    Friend Sub AnswerOpenFiles(Names As String)
-        AnswerDialog("DialogForm", Sub(D)
-                                       D.Controls.OfType(Of ComboBox).First(Function(C) C.GetType Is GetType(ComboBox) AndAlso C.DropDownStyle = ComboBoxStyle.DropDown).Text = Names
-                                       ClickButton(D, "Open")
-                                   End Sub)
-    End Sub
-
-End Module

@@ -34,7 +34,7 @@ Public Class PersistenceTests
             F.ListTracksNew.FocusRow(F.ListTracksNew.Items(1), True)
             F.RateSelectedToolStripMenuItem.DropDownItems(6).PerformClick()
             Assert.EndsWith("|Second|Album A|002|7", TrackRows(F)(1))
-            AnswerDialog("Form", Sub(D) FillAndClick(D, "", "Road Trip", "OK"))
+            AnswerInput("Road Trip")
             F.NewPlaylistToolStripMenuItem.PerformClick()
             Assert.Equal("Road Trip", F.ListNew.Items(1).Cells(0).Text)
         Finally
@@ -98,7 +98,7 @@ Public Class PersistenceTests
         Dim F As frmMain = StartMain()
         Try
             AnswerDialog("MessageBoxForm", Sub(D)
-                                               AnswerDialog("DialogForm", Sub(O) FillAndClick(O, "playlist.txt", IO.Path.Combine(Old, "playlist.txt"), "Open"))
+                                               AnswerFileDialog(IO.Path.Combine(Old, "playlist.txt"), "Open")
                                                ClickButton(D, "Yes")
                                            End Sub)
             F.ImportYPlay1PlaylistsToolStripMenuItem.PerformClick()
@@ -175,49 +175,3 @@ End Class
 ''' TextBox; an Open/Save file dialog is a "DialogForm" whose file name ComboBox shows the
 ''' offered name. And a small web server on 127.0.0.1 for the update check.
 ''' </summary>
-Friend Module DialogAnswers
-
-    ''' <summary>
-    ''' Puts NewText into the first text box or combo box holding OldText, then clicks Button.
-    ''' </summary>
-    Friend Sub FillAndClick(D As Form, OldText As String, NewText As String, Button As String)
-        Dim Box As Control = D.Controls.Cast(Of Control).First(Function(C) (TypeOf C Is TextBox OrElse TypeOf C Is ComboBox) AndAlso C.Text = OldText)
-        Box.Text = NewText
-        ClickButton(D, Button)
-    End Sub
-
-    ''' <summary>
-    ''' Serves Files (path to content) on a free local port until closed; each path asked for is
-    ''' added to Asked.
-    ''' </summary>
-    Friend Function ServeFiles(Files As Dictionary(Of String, String), Asked As List(Of String)) As Net.HttpListener
-        Dim Port As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        Port.Start()
-        Dim Server As New Net.HttpListener
-        Server.Prefixes.Add("http://127.0.0.1:" & CType(Port.LocalEndpoint, Net.IPEndPoint).Port & "/")
-        Port.Stop()
-        Server.Start()
-        Dim T As New Threading.Thread(Sub()
-                                          Try
-                                              Do
-                                                  Dim C As Net.HttpListenerContext = Server.GetContext
-                                                  Dim Path As String = C.Request.Url.AbsolutePath
-                                                  SyncLock Asked
-                                                      Asked.Add(Path)
-                                                  End SyncLock
-                                                  If Files.ContainsKey(Path) Then
-                                                      Dim Body As Byte() = Text.Encoding.UTF8.GetBytes(Files(Path))
-                                                      C.Response.OutputStream.Write(Body, 0, Body.Length)
-                                                  Else
-                                                      C.Response.StatusCode = 404
-                                                  End If
-                                                  C.Response.Close()
-                                              Loop
-                                          Catch ex As Exception
-                                          End Try
-                                      End Sub) With {.IsBackground = True}
-        T.Start()
-        Return Server
-    End Function
-
-End Module

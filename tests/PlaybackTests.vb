@@ -115,10 +115,3 @@ End Class
 ''' <summary>
 ''' Raises a control's protected On... event as a click, drag or key press on it would.
 ''' </summary>
-Friend Module UserInput
-
-    Friend Sub Raise(Target As Control, Method As String, E As EventArgs)
-        Target.GetType.GetMethod(Method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {E.GetType}, Nothing).Invoke(Target, {E})
-    End Sub
-
-End Module
