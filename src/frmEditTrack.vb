@@ -173,9 +173,9 @@ Public Class frmEditTrack
     End Sub
 
     Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
-        ' The form is hidden, not closed, so the instance and its loaded media stay available to
+        ' Closing the dialog only hides it, so the instance and its loaded media stay available to
         ' the caller.
-        Me.Hide()
+        Me.Close()
         LibLorbetoWin.Globals.modGlobals.cDelay.DoEvents()
     End Sub
 
@@ -195,7 +195,7 @@ Public Class frmEditTrack
         ' Edits are already written by the worker as each one is queued. Save only reports OK to
         ' the caller.
         Me.DialogResult = DialogResult.OK
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub BGWork_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BGWork.DoWork

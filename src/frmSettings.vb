@@ -67,8 +67,8 @@ ErrorHandler:
 
     Private Sub cmdCheckForUpdate_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdCheckForUpdate.Click
         RaiseEvent CheckForUpdate()
-        Hide()
-        ' DoEvents lets the hide take effect before control returns to the caller.
+        Close()
+        ' DoEvents lets the close take effect before control returns to the caller.
         Application.DoEvents()
     End Sub
 
@@ -76,10 +76,10 @@ ErrorHandler:
     End Sub
 
     Private Sub cmdExit_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdExit.Click
-        ' The form is hidden, not closed, so edited controls keep their values. Reloading the
+        ' Closing the dialog only hides it, so edited controls keep their values. Reloading the
         ' stored settings discards unsaved edits before the form is shown again.
         ReadCurrent()
-        Hide()
+        Close()
         Application.DoEvents()
     End Sub
 
@@ -155,7 +155,7 @@ ErrorHandler:
         cSettings.sSet("SelectedSkin", cmbSkins.SelectedIndex + 1)
 
         cSettings.SaveSettings(SETTINGS_FILE)
-        Hide()
+        Close()
         Application.DoEvents()
 
     End Sub
@@ -289,7 +289,7 @@ ErrorHandler:
     Private Sub cmdCheckForBeta_Click(sender As Object, e As EventArgs) Handles cmdCheckForBeta.Click
 
         RaiseEvent CheckForBeta()
-        Hide()
+        Close()
         Application.DoEvents()
 
     End Sub

@@ -93,6 +93,7 @@ Public Class AppTests
             Dim Opened As String = FakeOpener(Home)
             Environment.SetEnvironmentVariable("PATH", IO.Path.Combine(Home, "bin") & ":" & Environment.GetEnvironmentVariable("PATH"))
             F.cmdSettings.PerformClick()
+            Assert.True(F.Enabled, "the main window stays disabled after Settings")
             Assert.Equal({"Invalid path. Please correct and try again.", "Junk and Music folders cannot be the same"}, Said)
             Assert.Equal(Before, IO.File.ReadAllText(Ini))
             Assert.Equal(SkinBG(3), SkinColour)

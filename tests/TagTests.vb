@@ -61,6 +61,7 @@ Public Class TagTests
                                          End Sub)
             F.ListTracksNew.FocusRow(F.ListTracksNew.Items(2), True)
             F.EditTrackDetailsToolStripMenuItem.PerformClick()
+            Assert.True(F.Enabled, "the main window stays disabled after Edit details")
             Assert.Single(Listed, Function(L) L.StartsWith("Title="))
             Assert.Contains("Artist=Cat", Listed)
             Assert.Contains("Album=Album B", Listed)
