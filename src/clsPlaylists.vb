@@ -334,9 +334,8 @@ Public Class clsPlaylists
     ''' </summary>
     Public Sub Sort()
         'sorts colPL in ascending order of SortOrder
-        Dim curPL As clsPlaylist, prevSortOrder As Integer = -1
+        Dim curPL As clsPlaylist
         Dim blnOk As Boolean
-        Dim intASF As Integer = 1
         Do
             blnOk = True
             For i As Integer = 2 To colPL.Count
@@ -347,7 +346,6 @@ Public Class clsPlaylists
                     colPL.Add(curPL, curPL.ID, before:=i - 1)
                 End If
             Next
-            intASF += 1
         Loop Until blnOk
     End Sub
 

@@ -45,13 +45,8 @@ Namespace LibLorbetoWin
         ''' cancelled.
         ''' </summary>
         Public Function GetOutputFilename(Title As String, StartFolder As String, DefaultName As String, Filter As String) As String
-            Using D As New SaveFileDialog
-                D.Title = Title
-                D.InitialDirectory = StartFolder
-                D.FileName = IO.Path.GetFileName(DefaultName)
-                D.Filter = DialogFilter(Filter)
-                If D.ShowDialog <> DialogResult.OK Then Return ""
-                Return D.FileName
+            Using D As New SaveFileDialog With {.Filter = DialogFilter(Filter)}
+                Return AskFile(D, Title, StartFolder, IO.Path.GetFileName(DefaultName))
             End Using
         End Function
 
@@ -60,12 +55,19 @@ Namespace LibLorbetoWin
         ''' </summary>
         Public Function AskForFilename(Title As String, StartFolder As String, DefaultName As String) As String
             Using D As New OpenFileDialog
-                D.Title = Title
-                D.InitialDirectory = StartFolder
-                D.FileName = DefaultName
-                If D.ShowDialog <> DialogResult.OK Then Return ""
-                Return D.FileName
+                Return AskFile(D, Title, StartFolder, DefaultName)
             End Using
+        End Function
+
+        ''' <summary>
+        ''' Shows a file dialog offering FileName; its chosen file, or "" when cancelled.
+        ''' </summary>
+        Private Function AskFile(D As FileDialog, Title As String, StartFolder As String, FileName As String) As String
+            D.Title = Title
+            D.InitialDirectory = StartFolder
+            D.FileName = FileName
+            If D.ShowDialog <> DialogResult.OK Then Return ""
+            Return D.FileName
         End Function
 
         ''' <summary>
