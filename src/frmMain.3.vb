@@ -224,10 +224,12 @@ Partial Class frmMain
                 End If
 
                 ' Help is checked against the original command line, not sCur, and ExitProg ends
-                ' the run after the message.
+                ' the run after the message. As with --exit, ExitAfterPlay keeps ExitProg from
+                ' saving the playlists and cache, which are not loaded yet.
                 If InStr(1, Microsoft.VisualBasic.Command, "--help", CompareMethod.Text) > 0 Then
                     'Show help
                     MsgBox("Usage: 'yPlay2 <file1.mp3> <file2.ogg> <file3.wav> <file4.wma> <file5.flac> <file.m3u> <fileN.mid>'" & vbCrLf & "--start=x.x --duration=x.x --fadein=x.x --fadeout=x.x" & "use the '--exit' command line option to exit after playing tracks.")
+                    ExitAfterPlay = True
                     ExitProg()
                 End If
                 sCur = Trim(sCur)

@@ -17,9 +17,16 @@ Public Class AppTests
         ' A start offset alone ends the run: one second from 20 s, long before the track ends.
         MakeTrack(MusicFile(Home, "Long.wav"), "A", "Long", "B", 1, 30)
         Assert.InRange(SecondsToEnd(Home, "--start=20 --duration=1 """ & MusicFile(Home, "Long.wav") & """"), 1, 8)
+        ' --help leaves a playlist with a track and a rating, and the cache, as they were.
+        ListTests.WritePlaylists(Home, "Evening", "01 Alpha.wav")
+        Dim Files As String() = {"Playlist.xml", "yPlay2Cache.xml"}.Select(Function(N) IO.Path.Combine(DataFolder(Home), N)).ToArray
+        IO.File.WriteAllText(Files(0), IO.File.ReadAllText(Files(0)).Replace("<Ratings>", "<Ratings><Rating><Score>7</Score><Filename>01 Alpha.wav</Filename></Rating>"))
+        IO.File.WriteAllText(Files(1), "<YPLAYCACHE><ITEM><Filename><![CDATA[" & A & "]]></Filename><Duration>3</Duration></ITEM></YPLAYCACHE>")
+        Dim Saved As String() = Files.Select(AddressOf IO.File.ReadAllText).ToArray
         Dim Help As Process = StartDriver(Home, "HelpAnswered", "--help")
         Assert.True(EndsBy(Help, 20), "--help did not end")
         Assert.StartsWith("Usage: 'yPlay2 <file1.mp3>", Help.StandardOutput.ReadToEnd)
+        Assert.Equal(Saved, Files.Select(AddressOf IO.File.ReadAllText).ToArray)
     End Sub
 
     Private Shared Function SecondsToEnd(Home As String, Arguments As String) As Double
