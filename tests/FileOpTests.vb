@@ -10,7 +10,7 @@ Public Class FileOpTests
         Dim F As frmMain = StartMain()
         Try
             Pick(F, "01 Alpha.wav", "02 Beta.wav")
-            ContextClick(F, F.RateSelectedToolStripMenuItem.DropDownItems(6))
+            Assert.True(Repaints(F.ListTracksNew, 1, Sub() ContextClick(F, F.RateSelectedToolStripMenuItem.DropDownItems(6))), "the rated row was not redrawn")
             Assert.Equal({"7", "7", ""}, TrackRows(F).Select(Function(R) R.Split("|"c)(9)))
             F.cmdPlay.PerformClick()
             Assert.True(WaitFor(Function() F.lblRating.Text = "7"))

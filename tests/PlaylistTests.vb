@@ -20,7 +20,7 @@ Public Class PlaylistTests
                 AnswerInput(Title)
                 F.NewPlaylistToolStripMenuItem.PerformClick()
             Next
-            PlaylistMenu(F, 2, F.tsmRenamePL, Sub() AnswerInput("Gym"))
+            Assert.True(PlaylistMenu(F, 2, F.tsmRenamePL, Sub() AnswerInput("Gym")), "the renamed playlist was not redrawn")
             Assert.Equal({"All tracks|3", "Road|-", "Gym|-"}, Playlists(F))
 
             ClickRow(F.ListNew, 0)
@@ -101,14 +101,14 @@ Public Class PlaylistTests
 
     ''' <summary>
     ''' Clicks playlist Index, opens the playlists' menu on it and clicks Item, after arming
-    ''' Answer for the dialog the item opens.
+    ''' Answer for the dialog the item opens. True when the click redrew the playlist's row.
     ''' </summary>
-    Private Sub PlaylistMenu(F As frmMain, Index As Integer, Item As ToolStripMenuItem, Answer As Action)
+    Private Function PlaylistMenu(F As frmMain, Index As Integer, Item As ToolStripMenuItem, Answer As Action) As Boolean
         ShowMenu(F.ListNew, Index)
         If Answer IsNot Nothing Then Answer()
-        Item.PerformClick()
+        PlaylistMenu = Repaints(F.ListNew, Index, AddressOf Item.PerformClick)
         F.ctxPL.Close()
         Pump(100)
-    End Sub
+    End Function
 
 End Class

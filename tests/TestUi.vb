@@ -21,6 +21,21 @@ Friend Module TestUi
         Throw New ArgumentException("row " & Index & " is not shown")
     End Function
 
+    ''' <summary>
+    ''' Runs Act and tells whether the list was invalidated over its row Index once that row held
+    ''' the texts it has after Act, so that the change gets drawn.
+    ''' </summary>
+    Friend Function Repaints(List As SJList, Index As Integer, Act As Action) As Boolean
+        Dim Row As clsRow = List.Items(Index), Area As Point = RowPoint(List, Index)
+        Dim Texts As Func(Of String) = Function() String.Join("|", Enumerable.Range(0, Row.Cells.Count).Select(Function(I) Row.Cells(I).Text))
+        Dim Seen As New List(Of String)
+        Dim Record As InvalidateEventHandler = Sub(S, E) If E.InvalidRect.Contains(Area) Then Seen.Add(Texts())
+        AddHandler List.Invalidated, Record
+        Act()
+        RemoveHandler List.Invalidated, Record
+        Return Seen.Contains(Texts())
+    End Function
+
     Friend Sub ClickRow(List As SJList, Index As Integer)
         Dim P As Point = RowPoint(List, Index)
         Raise(List, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, P.X, P.Y, 0))

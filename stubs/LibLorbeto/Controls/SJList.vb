@@ -26,7 +26,7 @@ Namespace LibLorbetoControls.CustomControls
         ' Extra pixels above and below the text of each row.
         Public Property RowPadding As Integer
 
-        Private ReadOnly mItems As New clsGridRows With {.Owned = True}
+        Private ReadOnly mItems As New clsGridRows With {.List = Me}
         Private mHeader As New clsRow
         Private mFocused As clsRow
         Private mAnchor As clsRow

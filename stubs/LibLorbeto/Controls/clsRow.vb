@@ -18,7 +18,20 @@ Namespace LibLorbetoControls.CustomControls
     End Module
 
     Public Class clsCell
+        Private mText As String
+        ' The row holding the cell; a new text repaints the list that row is in.
+        Friend Row As clsRow
+
         Public Property Text As String
+            Get
+                Return mText
+            End Get
+            Set(value As String)
+                mText = value
+                If Row IsNot Nothing AndAlso Row.Owner IsNot Nothing Then Row.Owner.List.RedrawBody()
+            End Set
+        End Property
+
         Public Property Alignment As CellAlignment
         ' The column width in pixels, used on the header's cells only. 0 lets the list choose it.
         Public Property Width As Integer
@@ -33,10 +46,12 @@ Namespace LibLorbetoControls.CustomControls
     ''' </summary>
     Public Class clsCells
         Private ReadOnly mCells As New List(Of clsCell)
+        Friend Row As clsRow
 
         ' Cells are only ever reached by position, so the key is not kept.
         Public Sub Add(Cell As clsCell, Optional Key As String = "", Optional Before As Object = Nothing, Optional After As Object = Nothing)
             mCells.Insert(InsertAt(mCells.Count, Before, After), Cell)
+            Cell.Row = Row
         End Sub
 
         Default Public ReadOnly Property Item(Index As Integer) As clsCell
@@ -59,7 +74,7 @@ Namespace LibLorbetoControls.CustomControls
         ' Text colour. Color.Empty draws the row in the list's ForeColor.
         Public Property FG As Color = Color.Empty
         Public Property Selected As Boolean
-        Public ReadOnly Property Cells As New clsCells
+        Public ReadOnly Property Cells As New clsCells With {.Row = Me}
         ' The Items of the list the row is in, which gives its Index.
         Friend Owner As clsGridRows
         Private mIndex As Integer
@@ -109,14 +124,14 @@ Namespace LibLorbetoControls.CustomControls
         Implements IEnumerable
 
         Private ReadOnly mRows As New List(Of clsRow)
-        ' Set on a list's own Items, whose rows take their Index from here.
-        Friend Owned As Boolean
+        ' Set on a list's own Items: the list, whose rows take their Index from here.
+        Friend List As SJList
 
         ' A non-empty Key becomes the row's key. Before and After are positions.
         Public Sub Add(Row As clsRow, Optional Key As String = "", Optional Before As Object = Nothing, Optional After As Object = Nothing)
             If Key <> "" Then Row.Key = Key
             mRows.Insert(InsertAt(mRows.Count, Before, After), Row)
-            If Owned Then Row.Owner = Me
+            If List IsNot Nothing Then Row.Owner = Me
         End Sub
 
         Default Public ReadOnly Property Item(Index As Integer) As clsRow
