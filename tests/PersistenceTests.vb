@@ -1,5 +1,3 @@
-Imports LibLorbetoControls.CustomControls
-
 ''' <summary>
 ''' What the player keeps in its data folder and reads back at the next start (cache, playlists
 ''' and ratings, bookmarks, imported version 1 playlists), and the update check.
@@ -163,10 +161,6 @@ Public Class PersistenceTests
         Assert.Contains("Exiting program", IO.File.ReadAllText(IO.Path.Combine(DataFolder(Home), "log.txt")))
         Assert.Equal(Saved, Files.Select(Function(N) IO.File.ReadAllText(N)).ToArray)
     End Sub
-
-    Private Shared Function PlaylistRows(F As frmMain) As String()
-        Return F.ListNew.Items.Cast(Of clsRow).Select(Function(R) R.Cells(0).Text & "|" & R.Cells(1).Text).ToArray
-    End Function
 
 End Class
 

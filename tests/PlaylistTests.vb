@@ -1,5 +1,3 @@
-Imports LibLorbetoControls.CustomControls
-
 ''' <summary>
 ''' Job 7: the playlists, made, edited and reordered through their menu and by dragging, kept in
 ''' Playlist.xml over a restart.
@@ -21,7 +19,7 @@ Public Class PlaylistTests
                 F.NewPlaylistToolStripMenuItem.PerformClick()
             Next
             Assert.True(PlaylistMenu(F, 2, F.tsmRenamePL, Sub() AnswerInput("Gym")), "the renamed playlist was not redrawn")
-            Assert.Equal({"All tracks|3", "Road|-", "Gym|-"}, Playlists(F))
+            Assert.Equal({"All tracks|3", "Road|-", "Gym|-"}, PlaylistRows(F))
 
             ClickRow(F.ListNew, 0)
             PressCtrl(F, Keys.A)
@@ -30,40 +28,40 @@ Public Class PlaylistTests
             F.tsmAddTo.ShowDropDown()
             F.tsmAddTo.DropDownItems.Cast(Of ToolStripItem).Single(Function(I) I.Text = "Gym").PerformClick()
             F.ctxFileList.Close()
-            Assert.Equal({"All tracks|3", "Road|3", "Gym|1"}, Playlists(F))
+            Assert.Equal({"All tracks|3", "Road|3", "Gym|1"}, PlaylistRows(F))
             ClickRow(F.ListNew, 1)
             ClickRow(F.ListTracksNew, 0)
             F.tsmRemoveFromList.PerformClick()
             Assert.Equal({"02 Beta.wav", "03 Gamma.wav"}, TrackFiles(F).Select(AddressOf IO.Path.GetFileName))
-            Assert.Equal("Road|2", Playlists(F)(1))
+            Assert.Equal("Road|2", PlaylistRows(F)(1))
 
             IO.File.Move(MusicFile(Home, "03 Gamma.wav"), MusicFile(Home, "03 Gamma Remix.wav"))
             PlaylistMenu(F, 2, F.tsmLocateMissing, Sub() AnswerMessageBox("Yes"))
             Assert.Equal({"03 Gamma Remix.wav"}, TrackFiles(F).Select(AddressOf IO.Path.GetFileName))
             MakeTrack(MusicFile(Home, "04 Delta.wav"), "Dee", "Fourth", "Album B", 4)
             PlaylistMenu(F, 0, F.tsmRescan, Nothing)
-            Assert.Equal("All tracks|4", Playlists(F)(0))
+            Assert.Equal("All tracks|4", PlaylistRows(F)(0))
             PlaylistMenu(F, 0, F.ExportAllToM3UToolStripMenuItem, Sub() AnswerMessageBox("OK"))
             Assert.Contains("03 Gamma Remix.wav", IO.File.ReadAllText(MusicFile(Home, "Gym.m3u")))
             Assert.Contains("04 Delta.wav", IO.File.ReadAllText(MusicFile(Home, "All tracks.m3u")))
 
             ClickRow(F.ListNew, 2)
             DragRows(F.ListNew, F.ListNew, 1)
-            Assert.Equal({"All tracks|4", "Gym|1", "Road|2"}, Playlists(F))
+            Assert.Equal({"All tracks|4", "Gym|1", "Road|2"}, PlaylistRows(F))
         Finally
             CloseMain(F)
         End Try
 
         F = StartMain()
         Try
-            Assert.Equal({"All tracks|4", "Gym|1", "Road|2"}, Playlists(F))
+            Assert.Equal({"All tracks|4", "Gym|1", "Road|2"}, PlaylistRows(F))
             PlaylistMenu(F, 2, F.tsmAssociateWithFolder, Sub() AnswerFileDialog(Live))
             Assert.Equal({IO.Path.Combine(Live, "Encore.wav")}, TrackFiles(F))
             PlaylistMenu(F, 2, F.tsmChangeFolder, Sub() AnswerFileDialog(Studio))
             Assert.Equal({IO.Path.Combine(Studio, "Take.wav")}, TrackFiles(F))
-            Assert.Equal({"All tracks|4", "Gym|1", "Studio|1"}, Playlists(F))
+            Assert.Equal({"All tracks|4", "Gym|1", "Studio|1"}, PlaylistRows(F))
             PlaylistMenu(F, 1, F.DeletePlaylistToolStripMenuItem, Sub() AnswerMessageBox("Yes"))
-            Assert.Equal({"All tracks|4", "Studio|1"}, Playlists(F))
+            Assert.Equal({"All tracks|4", "Studio|1"}, PlaylistRows(F))
             Assert.DoesNotContain("Gym", IO.File.ReadAllText(IO.Path.Combine(DataFolder(Home), "Playlist.xml")))
         Finally
             CloseMain(F)
@@ -89,15 +87,11 @@ Public Class PlaylistTests
             F.NewPlaylistToolStripMenuItem.PerformClick()
             PlaylistMenu(F, 1, F.tsmRenamePL, Sub() AnswerInput(" "))
             PlaylistMenu(F, 1, F.DeletePlaylistToolStripMenuItem, Sub() AnswerMessageBox("No"))
-            Assert.Equal({"All tracks|3", "Mix|1"}, Playlists(F))
+            Assert.Equal({"All tracks|3", "Mix|1"}, PlaylistRows(F))
         Finally
             CloseMain(F)
         End Try
     End Sub
-
-    Private Function Playlists(F As frmMain) As String()
-        Return F.ListNew.Items.Cast(Of clsRow).Select(Function(R) R.Cells(0).Text & "|" & R.Cells(1).Text).ToArray
-    End Function
 
     ''' <summary>
     ''' Clicks playlist Index, opens the playlists' menu on it and clicks Item, after arming

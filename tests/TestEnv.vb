@@ -130,8 +130,18 @@ Friend Module TestEnv
     ''' The texts of the track list's rows, one string a row with the cells joined by "|".
     ''' </summary>
     Friend Function TrackRows(F As frmMain) As String()
-        Return F.ListTracksNew.Items.Cast(Of LibLorbetoControls.CustomControls.clsRow).Select(
-            Function(R) String.Join("|", Enumerable.Range(0, R.Cells.Count).Select(Function(I) R.Cells(I).Text))).ToArray
+        Return F.ListTracksNew.Items.Cast(Of LibLorbetoControls.CustomControls.clsRow).Select(AddressOf RowText).ToArray
+    End Function
+
+    Friend Function RowText(R As LibLorbetoControls.CustomControls.clsRow) As String
+        Return String.Join("|", Enumerable.Range(0, R.Cells.Count).Select(Function(I) R.Cells(I).Text))
+    End Function
+
+    ''' <summary>
+    ''' The playlists' rows, each its title and count joined by "|".
+    ''' </summary>
+    Friend Function PlaylistRows(F As frmMain) As String()
+        Return F.ListNew.Items.Cast(Of LibLorbetoControls.CustomControls.clsRow).Select(Function(R) R.Cells(0).Text & "|" & R.Cells(1).Text).ToArray
     End Function
 
     ''' <summary>

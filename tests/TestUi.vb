@@ -27,13 +27,12 @@ Friend Module TestUi
     ''' </summary>
     Friend Function Repaints(List As SJList, Index As Integer, Act As Action) As Boolean
         Dim Row As clsRow = List.Items(Index), Area As Point = RowPoint(List, Index)
-        Dim Texts As Func(Of String) = Function() String.Join("|", Enumerable.Range(0, Row.Cells.Count).Select(Function(I) Row.Cells(I).Text))
         Dim Seen As New List(Of String)
-        Dim Record As InvalidateEventHandler = Sub(S, E) If E.InvalidRect.Contains(Area) Then Seen.Add(Texts())
+        Dim Record As InvalidateEventHandler = Sub(S, E) If E.InvalidRect.Contains(Area) Then Seen.Add(RowText(Row))
         AddHandler List.Invalidated, Record
         Act()
         RemoveHandler List.Invalidated, Record
-        Return Seen.Contains(Texts())
+        Return Seen.Contains(RowText(Row))
     End Function
 
     Friend Sub ClickRow(List As SJList, Index As Integer)
