@@ -122,6 +122,7 @@ Err_Handler:
                 End If
             End If
         Next
+        Load = True
 
     End Function
 

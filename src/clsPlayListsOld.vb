@@ -152,10 +152,11 @@ Class clsPlayListsOld
                 sb.AppendLine(A & ":*" & FolderName(A))
             Else
                 With Playlist(A)
+                    lastS = ""
                     For b = 1 To .Count
                         S = Playlists(A)(b)
-                        ' lastS is not reset between playlists, so a song is skipped whenever it
-                        ' matches the line just written, even across playlists.
+                        ' lastS is reset for each playlist, so a song is skipped only when it
+                        ' repeats the line just written for the same playlist.
                         If S <> lastS Then
                             sb.AppendLine(A & ":" & S)
                             lastS = S
@@ -210,9 +211,10 @@ Err_PL:
                         Else
                             song = Trim(item(1))
                             song = FileWithFullPath(song) 'Expand autofile notations
-                            ' A duplicate song in the same playlist throws. The error handler logs
+                            ' Keyed by the stripped path, as AddToPL and RemoveFromPL look it up. A
+                            ' duplicate song in the same playlist throws. The error handler logs
                             ' it and continues with the next line.
-                            Playlists(PLindex).Add(song, song)
+                            Playlists(PLindex).Add(song, StripMusicFolder(song))
                         End If
                     End If
                 End If

@@ -39,6 +39,8 @@ Public Class clsPlaylist
         mvarVirtualFolder = ""
         mvarTitle = ""
         mvarSortOrder = 0
+        mvarRating = 0
+        VirtualFilled = False
     End Sub
 
     Public Property ID() As Integer
@@ -137,10 +139,10 @@ Public Class clsPlaylist
         Try
             Filename = StripMusicFolder(Filename)
             If mvarFilenames.Contains(Filename) Then mvarFilenames.Remove(Filename)
-            ' The before key is only the file part of BeforeFilename. If that is not a key,
+            ' The before key is stripped the same way as the stored keys. If it is not a key,
             ' Add throws and the error is only logged, and a file removed on the line above
             ' stays removed.
-            mvarFilenames.Add(Filename, Filename, before:=cFile.FileOnly(BeforeFilename))
+            mvarFilenames.Add(Filename, Filename, before:=StripMusicFolder(BeforeFilename))
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
         End Try
@@ -248,7 +250,7 @@ ErrorHandler:
                 End If
                 For Each strF In objFE
                     'Files outside the music folder keep their full path, files in the music folder are stored relative to it
-                    If mvarVirtualFolder <> MusicFolder Then strF = IO.Path.Combine(mvarVirtualFolder, strF)
+                    If mvarVirtualFolder <> MusicFolder Then strF = StripMusicFolder(IO.Path.Combine(mvarVirtualFolder, strF))
                     If mvarFilenames.Contains(strF) = False Then mvarFilenames.Add(strF, strF)
                 Next
                 objFE.Clear()

@@ -210,9 +210,8 @@ Public Class clsPlaylists
                 sb.AppendLine("</Rating>")
             Next
             sb.AppendLine("</Ratings>")
-            ' Any error returns False without logging.
-            cFile.WriteUnicodeForced(mvarXMLFileWithPath, sb.ToString) 'SAVE UTF
-            Return True
+            ' A failed write, or any error, returns False without logging.
+            Return cFile.WriteUnicodeForced(mvarXMLFileWithPath, sb.ToString) 'SAVE UTF
         Catch ex As Exception
         End Try
     End Function
@@ -306,6 +305,7 @@ Public Class clsPlaylists
                 p.SortOrder = so
                 so += 1
             Next
+            Return True
         End If
     End Function
     ''' <summary>

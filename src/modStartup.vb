@@ -14,7 +14,8 @@ Public Module modStartup
         Try
             Application.Run(New frmMain)
         Catch ex As Exception
-
+            LibLorbetoWin.Globals.modGlobals.cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod())
+            LibLorbetoWin.Globals.modGlobals.cLog.WriteActionsToLog()
         End Try
 
     End Sub

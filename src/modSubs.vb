@@ -38,7 +38,7 @@ Module modSubs
             For i As Integer = lines - 1 To 0 Step -1
                 ' Order is a 1-based Collection of the row indices not yet used. Removing the
                 ' drawn position below means no index is taken twice.
-                rnds = rnd.Next(1, i + 1)
+                rnds = rnd.Next(1, i + 2)
                 sortList(i) = Source.Items(Order(rnds))
                 Order.Remove(rnds)
             Next i
@@ -119,7 +119,7 @@ Module modSubs
         'create random list of items
 
         For i As Integer = lines - 1 To 0 Step -1
-            rnds = rnd.Next(1, i + 1)
+            rnds = rnd.Next(1, i + 2)
             sortList(i) = Source.Items(Order(rnds))
             Order.Remove(rnds)
         Next i
