@@ -53,9 +53,9 @@ Public Class clsSkinPNG
         Try
 
             Dim L As Integer = 0
-            ' X runs to Width inclusive, giving Width \ 86 + 1 tiles. For example, a width of 860
-            ' gives 11 tiles, the last starting at X=860.
-            For X = 0 To MainBar.Width Step OrigWidth
+            ' One tile for each 86 pixels that the image holds. For example, a width of 860 gives
+            ' 10 tiles, the last starting at X=774.
+            For X = 0 To MainBar.Width - 1 Step OrigWidth
 
                 Lg = New Bitmap(LgWidth, LgHeight)
                 G = Graphics.FromImage(Lg)
@@ -72,6 +72,7 @@ Public Class clsSkinPNG
 
                 L = L + 1
             Next
+            MainBar.Dispose()
 
             ' On failure, icons cut so far stay in the collections.
             Load = True

@@ -35,8 +35,8 @@ Public Class clsSkinsPNG
 
     ''' <summary>
     ''' Skin file 1 is the icon overlay. It is loaded once and drawn onto every other skin. Any
-    ''' exception, including a missing file 1, ends the loop early. The result is True only if at
-    ''' least one skin was loaded.
+    ''' exception, including a missing file 1, is logged and ends the loop early. The result is
+    ''' True only if at least one skin was loaded.
     ''' </summary>
     Public Function LoadSkins() As Boolean
         colSkins.Clear()
@@ -56,9 +56,10 @@ Public Class clsSkinsPNG
                     End If
                 End If
             Next
+            MainBar.Dispose()
 
         Catch ex As Exception
-
+            cLog.AddAction(ex, Reflection.MethodBase.GetCurrentMethod)
         End Try
 
 

@@ -86,7 +86,7 @@
         Me.lstBM.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.lstBM.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended
         Me.lstBM.Size = New System.Drawing.Size(132, 164)
-        Me.lstBM.Sorted = True
+        Me.lstBM.Sorted = False
         Me.lstBM.TabIndex = 0
         '
         'frmBookmarks

@@ -67,7 +67,7 @@ Friend Class frmBookmarks
             ' Missing keys come back as the default 0 and are skipped, as are stored values of
             ' zero or less.
             If temp > 0 Then
-                lstBM.Items.Add(ToTimeValues(temp))
+                AddInTimeOrder(temp)
             End If
         Next
         If lstBM.Items.Count() > 0 Then lstBM.SelectedIndex = 0
@@ -83,19 +83,30 @@ Friend Class frmBookmarks
         cBM.sSet(CurrentFile & "_count", lastcount + 1)
         ' SaveBookmarks below rewrites every numbered key from the list anyway.
         cBM.sSet(CurrentFile & "_" & lastcount + 1, Seconds)
-        lstBM.Items.Add(ToTimeValues(Seconds))
+        AddInTimeOrder(Seconds)
         SaveBookmarks()
+    End Sub
+    Private Sub AddInTimeOrder(Seconds As Double)
+        ' As text "10:00" would sort before "9:00", so the place is found by time.
+        Dim Index As Integer = 0
+        Do While Index < lstBM.Items.Count AndAlso TextToSeconds(CStr(lstBM.Items(Index))) <= Seconds
+            Index += 1
+        Loop
+        lstBM.Items.Insert(Index, ToTimeValues(Seconds))
     End Sub
     Function NextBookmark() As Double
         If lstBM.Items.Count = 0 Then
             NextBookmark = -1
         Else
             ' Wraps from the last bookmark to the first; with nothing selected, -1 plus 1 selects
-            ' the first.
-            If lstBM.SelectedIndex = lstBM.Items.Count - 1 Then
+            ' the first. The list allows several selected items, so the selection is cleared
+            ' first, or the new item would only be added to it.
+            Dim Current As Integer = lstBM.SelectedIndex
+            lstBM.ClearSelected()
+            If Current = lstBM.Items.Count - 1 Then
                 lstBM.SelectedIndex = 0
             Else
-                lstBM.SelectedIndex = lstBM.SelectedIndex + 1
+                lstBM.SelectedIndex = Current + 1
             End If
             NextBookmark = TextToSeconds(lstBM.Text)
         End If
@@ -126,8 +137,8 @@ Friend Class frmBookmarks
         count = BMCount()
         cBM.sSet(CurrentFile & "_count", count)
         For cnt = 1 To count
-            ' The list is sorted, so keys are renumbered in time order, not in the order they were
-            ' added.
+            ' The list is kept in time order, so keys are renumbered in time order, not in the
+            ' order they were added.
             cBM.sSet(CurrentFile & "_" & cnt, TextToSeconds(CStr(lstBM.Items.Item(cnt - 1))))
         Next
         cBM.SaveSettings(BookmarkFile)

@@ -123,6 +123,8 @@ Public Class frmEditTrack
     ''' </summary>
     Private Sub AddItem(ByVal Key As String, ByVal UsingField As String)
         Dim P As String = Me.Media.getItemInfo(Key)
+        ' An empty field shows the fallback value the caller found, such as the Author for Artist.
+        If P = "" AndAlso UsingField <> Key Then P = UsingField
         If Not Me.ListView1.Items.ContainsKey(Key) Then
             Dim LI As ListViewItem = Me.ListView1.Items.Add(Key, Key, -1)
             LI.SubItems.Add(P)
@@ -140,6 +142,9 @@ Public Class frmEditTrack
         If Not Me.ListView1.FocusedItem.ForeColor = Color.Gray Then
             Me.cmdSet.Enabled = True
             Me.cmdClear.Enabled = True
+        Else
+            Me.cmdSet.Enabled = False
+            Me.cmdClear.Enabled = False
         End If
 
         ' Undo is offered only while the shown value differs from the loaded one.
@@ -167,9 +172,12 @@ Public Class frmEditTrack
         Dim Task As New clsTask
         Task.Key = Key
         Task.Value = Value
-        Me.colTodo.Add(Task)
-        ' Each worker run handles exactly one task from the front of the queue.
-        Me.BGWork.RunWorkerAsync()
+        SyncLock Me.colTodo
+            Me.colTodo.Add(Task)
+        End SyncLock
+        ' Each worker run handles exactly one task from the front of the queue. A busy worker
+        ' starts again for the next task when it completes.
+        If Not Me.BGWork.IsBusy Then Me.BGWork.RunWorkerAsync()
     End Sub
 
     Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
@@ -192,16 +200,22 @@ Public Class frmEditTrack
     End Sub
 
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
-        ' Edits are already written by the worker as each one is queued. Save only reports OK to
-        ' the caller.
+        ' Edits are written by the worker as each one is queued. Save waits until the queue is
+        ' written, then reports OK to the caller.
+        Do While Me.BGWork.IsBusy OrElse Me.colTodo.Count > 0
+            LibLorbetoWin.Globals.modGlobals.cDelay.DoEvents()
+        Loop
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
 
     Private Sub BGWork_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BGWork.DoWork
         If Me.colTodo.Count > 0 Then
-            Dim Job As clsTask = DirectCast(Me.colTodo.Item(1), clsTask)
-            Me.colTodo.Remove(1)
+            Dim Job As clsTask
+            SyncLock Me.colTodo
+                Job = DirectCast(Me.colTodo.Item(1), clsTask)
+                Me.colTodo.Remove(1)
+            End SyncLock
 
             ' Nothing is written when the file already holds the value, and writes to read-only
             ' fields are skipped without notice.
@@ -214,7 +228,7 @@ Public Class frmEditTrack
     End Sub
 
     Private Sub BGWork_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BGWork.RunWorkerCompleted
-
+        If Me.colTodo.Count > 0 Then Me.BGWork.RunWorkerAsync()
     End Sub
 
     Private Sub cmdClear_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClear.Click

@@ -127,7 +127,7 @@ Friend Class frmMini
         lblTime.ForeColor = cSkins.FG
     End Sub
 
-    Private Sub lblTime_Change()
+    Private Sub lblTime_Change() Handles lblTime.TextChanged
         ToolTip1.SetToolTip(picBG, lblTime.Text & " > " & lblTrack.Text)
     End Sub
 
@@ -254,8 +254,8 @@ Friend Class frmMini
         picBG.Top = 0
         picBG.Width = Width
         picBG.Height = Height
-        lblTime.Font = New System.Drawing.Font(lblTime.Font, System.Drawing.FontStyle.Bold)
-        lblTrack.Font = New System.Drawing.Font(lblTrack.Font, System.Drawing.FontStyle.Bold)
+        If Not lblTime.Font.Bold Then lblTime.Font = New System.Drawing.Font(lblTime.Font, System.Drawing.FontStyle.Bold)
+        If Not lblTrack.Font.Bold Then lblTrack.Font = New System.Drawing.Font(lblTrack.Font, System.Drawing.FontStyle.Bold)
         lblTrack.Text = "yPlay2 by Northwind Audio"
         lblTime.Visible = True
         lblTrack.Visible = True
@@ -379,11 +379,15 @@ LocalError:
         ' one. With width 200 and NewPerc 75 the fill is 50.
         NewW = CInt(PicVol.ClientSize.Width - (PicVol.ClientSize.Width / 100 * NewPerc))
         bmap = New Bitmap(PicVol.ClientRectangle.Width, PicVol.ClientRectangle.Height)
+        Dim OldImage As Image = PicVol.BackgroundImage
 
         g = Graphics.FromImage(bmap)
         g.Clear(SystemColors.Control)
-        g.FillRectangle(New System.Drawing.SolidBrush(VolumeBarColour), 0, 0, NewW, PicVol.ClientSize.Height)
+        Using Brush As New System.Drawing.SolidBrush(VolumeBarColour)
+            g.FillRectangle(Brush, 0, 0, NewW, PicVol.ClientSize.Height)
+        End Using
         PicVol.BackgroundImage = bmap
+        If OldImage IsNot Nothing Then OldImage.Dispose()
         g.Dispose()
 
     End Sub

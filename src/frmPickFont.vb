@@ -88,7 +88,8 @@ Friend Class frmPickFont
 
     Private Sub SaveCurrentFont()
         Globals.cSettings.sSet(mvarItemName & "FontSize", cmbFontSize.Text)
-        Globals.cSettings.sSet(mvarItemName & "FontName", cmbFontName.Text)
+        ' With no name selected the stored name is kept.
+        If cmbFontName.Text <> "" Then Globals.cSettings.sSet(mvarItemName & "FontName", cmbFontName.Text)
     End Sub
 
     Private Sub frmPickFont_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
