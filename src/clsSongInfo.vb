@@ -12,7 +12,7 @@ Public Class clsSongInfo
     Public Track As String = ""
     Public Filename As String = ""
     Public Rating As Integer
-    Public FileSize As Long
+    Public FileSize As Double
     Public FileDate As Date
 
     Public Function DataAsXML() As String
@@ -36,7 +36,7 @@ Public Class clsSongInfo
         S = vbTab + vbTab + cXML.EncloseInt(Bitrate, "<Bitrate>", "</BitRate>") : sb.AppendLine(S)
         S = vbTab + vbTab + cXML.EncloseInt(Rating, "<Rating>", "</Rating>") : sb.AppendLine(S)
         S = vbTab + vbTab + cXML.EncloseDate(FileDate, "<FileDate>", "</FileDate>") : sb.AppendLine(S)
-        S = vbTab + vbTab + cXML.EncloseInt(FileSize, "<FileSize>", "</FileSize>") : sb.AppendLine(S)
+        S = vbTab + vbTab + cXML.EncloseFloat(FileSize, "<FileSize>", "</FileSize>") : sb.AppendLine(S)
         ' VBR is written only when True.
         If isVBR Then
             S = vbTab + vbTab + cXML.EncloseBool(isVBR, "<VBR>", "</VBR>") : sb.AppendLine(S)
@@ -65,7 +65,7 @@ Err_Exit:
             Track = cXML.ExtractCData(XMLData, "<Track>", "</Track>")
             ModDate = cXML.ExtractDate(XMLData, "<ModDate>", "</ModDate>")
             FileDate = cXML.ExtractDate(XMLData, "<FileDate>", "</FileDate>")
-            FileSize = cXML.ExtractInt(XMLData, "<FileSize>", "</FileSize>")
+            FileSize = cXML.ExtractFloat(XMLData, "<FileSize>", "</FileSize>")
             Duration = cXML.ExtractFloat(XMLData, "<Duration>", "</Duration>")
             Bitrate = cXML.ExtractInt(XMLData, "<Bitrate>", "</BitRate>")
             Rating = cXML.ExtractInt(XMLData, "<Rating>", "</Rating>")

@@ -478,6 +478,7 @@ Partial Friend Class frmMain
                 Filename = FileWithFullPath(Filename)
                 If PrevFilename <> Filename Then
                     FilesCol.Add(Filename, "", Nothing, Nothing)
+                    PrevFilename = Filename
                 End If
             Next
             NormalMouse()

@@ -163,15 +163,16 @@ Partial Friend Class frmMain
     Private Sub ClickedPlay()
 
         Dim v As Object
-        Dim lPlayState As WMPLib.WMPPlayState
-        ' CurrentFile is cleared first, so an empty or missing Tag ends in the prompt rather than
-        ' a play attempt.
-        CurrentFile = ""
+        Dim lPlayState As WMPLib.WMPPlayState = Player.playState
         Try
 
+            ' A paused track resumes and stays the current file.
             If lPlayState = WMPLib.WMPPlayState.wmppsPaused Then
                 PausePlay()
             Else
+                ' CurrentFile is cleared first, so an empty or missing Tag ends in the prompt
+                ' rather than a play attempt.
+                CurrentFile = ""
                 If ListTracksNew.SelectedItems.Count > 0 Then
                     CurrentFile = ListTracksNew.SelectedItems(0).Tag
                 Else
@@ -218,6 +219,7 @@ Partial Friend Class frmMain
         Catch outerEx As Exception
             cLog.AddAction(outerEx, System.Reflection.MethodBase.GetCurrentMethod())
             ListTracksNew.ResumeUpdate()
+            NormalMouse()
         End Try
 
     End Sub
@@ -400,8 +402,9 @@ LbLExit:
         Exit Sub
 
 ErrHandler:
+        ' A failed rename changes nothing else: no playlist, rating, current file or row.
         cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod())
-        Resume Next
+        Resume LbLExit
 
     End Sub
 

@@ -95,6 +95,7 @@ Partial Class frmMain
             DisplayPLByID(EditingPL)
 
         Catch ex As Exception
+            Globals.cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod)
         End Try
     End Sub
 
@@ -338,10 +339,14 @@ err_:
         ' 40 = 30.
         Dim Y As Integer = PicVol.ClientSize.Height - (PicVol.ClientSize.Height / 100 * VolPercent)
         Dim B As New Drawing.Bitmap(PicVol.ClientRectangle.Width, PicVol.ClientRectangle.Height)
+        Dim OldImage As Drawing.Image = PicVol.BackgroundImage
         Dim G As Drawing.Graphics = Drawing.Graphics.FromImage(B)
         G.Clear(Drawing.SystemColors.Control)
-        G.FillRectangle(New Drawing.SolidBrush(VolumeBarColour), 0, Y, PicVol.ClientSize.Width, PicVol.ClientSize.Height)
+        Using Brush As New Drawing.SolidBrush(VolumeBarColour)
+            G.FillRectangle(Brush, 0, Y, PicVol.ClientSize.Width, PicVol.ClientSize.Height)
+        End Using
         PicVol.BackgroundImage = B
+        If OldImage IsNot Nothing Then OldImage.Dispose()
         G.Dispose()
     End Sub
     Private Sub CalcVolPosFromPicVol(ByVal Y As Integer)
@@ -433,7 +438,8 @@ err_:
                     ProgressBar1.Value = ProgressBar1.Value + 1
                 End If
             Next n
-        Catch
+        Catch ex As Exception
+            Globals.cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod)
         End Try
         ProgressBar1.Visible = False
         ListTracksNew.RedrawBody()
@@ -459,8 +465,9 @@ err_:
         'Add new info from file
         If S.FileSize = 0 AndAlso Globals.cFile.FileExists(Filename) Then
             Fm = New LibLorbeto.clsFileType(Filename)
-            Dim iM As Integer = CInt(Fm.lFileSize / 1024000)
-            S.FileSize = Convert.ToInt64(Math.Round(iM, 2))
+            ' Megabytes with their decimals, so only an empty file counts as missing.
+            Dim iM As Double = Fm.lFileSize / 1024000
+            S.FileSize = iM
             S.FileDate = Fm.dFileModDate
             Globals.cDelay.RegularDoEvents()
         End If
@@ -497,9 +504,9 @@ err_:
         If S.Track = "" Then
             S.Track = ExtractTrackFromFilename(Globals.cFile.FileOnly(Filename))
         End If
-        If S.Track <> "" Then
-            ' Numbers under 500 are zero-padded to three digits ("7" becomes "007"). 500 and above
-            ' are left as they are.
+        If IsNumeric(S.Track) Then
+            ' Numbers under 500 are zero-padded to three digits ("7" becomes "007"). 500 and above,
+            ' and tracks that are not a plain number such as "3/12", are left as they are.
             If CInt(S.Track) < 500 Then S.Track = Format(CInt(S.Track), "000")
         End If
         R.Cells.Item(8).Text = S.Track

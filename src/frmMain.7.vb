@@ -36,6 +36,8 @@ L0:
             RenameFromInfo(R, eRenameMode.ArtistTitle, False)
         Next
         ListTracksNew.RedrawBody()
+        cPlaylists.Save()
+        FillPlaylists()
         RescanFixedFolders()
     End Sub
 
@@ -154,6 +156,8 @@ L0:
             RenameFromInfo(R, eRenameMode.ArtistAlbumTrackTitle, False)
         Next
         ListTracksNew.RedrawBody()
+        cPlaylists.Save()
+        FillPlaylists()
 
 
         RescanFixedFolders()
@@ -270,7 +274,7 @@ L0:
             CurrentFileWithFullPath = FileWithFullPath(CurrentFileWithFullPath)
             CurrentMatchScore = 0
 
-            CurrentMatchOnly = cFile.FileWithoutExt(CurrentMatchOnly)
+            CurrentMatchOnly = cFile.FileWithoutExt(cFile.FileOnly(CurrentMatchOnly))
 
             ' Candidate words are split on spaces, so a lone "-" is a word too. It only matches a
             ' "-" from the missing name and then scores 1.
@@ -413,7 +417,7 @@ L0:
 
     Private Sub ShowMini()
         Mini.Top = cSettings.sGet("YP2MINITOP", 0)
-        Mini.Left = cSettings.sGet("YP2MINILEFT", Screen.PrimaryScreen.Bounds.Width - Mini.Width) / 2
+        Mini.Left = cSettings.sGet("YP2MINILEFT", (Screen.PrimaryScreen.Bounds.Width - Mini.Width) / 2)
         Mini.SetFormColours()
         ' The mini player is given the inverted figure 100 - VolPercent.
         Mini.SetVolume(100 - VolPercent)

@@ -220,10 +220,9 @@ Partial Friend Class frmMain
 
                                 If cFile.FileExists(File) = True Then
                                     Dim cFile As New clsFileType(File)
-                                    ' Size is a Long, so the value is whole and Math.Round has
-                                    ' nothing to round. For example, 3,584,000 bytes / 1,024,000 =
-                                    ' 3.5, which is stored as 4.
-                                    Dim Size As Long = cFile.lFileSize / 1024000
+                                    ' Rounded to two places for display. For example, 3,584,000
+                                    ' bytes / 1,024,000 = 3.5.
+                                    Dim Size As Double = cFile.lFileSize / 1024000
 
                                     ListRow.AddCell(Format(cFile.dFileModDate, "yyyy-MM-dd"))
                                     ListRow.AddCell(Math.Round(Size, 2) & " mb")
@@ -643,9 +642,11 @@ Partial Friend Class frmMain
         For Each item As clsRow In ListTracksNew.SelectedItems
             RenameFromInfo(item, eRenameMode.TitleOnly, False)
         Next
-        ' The list is redrawn and the fixed folders are rescanned once, after all renames, not
-        ' once per file.
+        ' The list is redrawn, the playlists saved and the fixed folders rescanned once, after all
+        ' renames, not once per file.
         ListTracksNew.RedrawBody()
+        cPlaylists.Save()
+        FillPlaylists()
         RescanFixedFolders()
     End Sub
     Private Sub frmMain_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp
@@ -676,7 +677,7 @@ Partial Friend Class frmMain
         Dim Fullname As String
         ' A separate player instance is used only to open media objects for tag editing, apart
         ' from the playing Player.
-        Dim WMP As New WMPLib.WindowsMediaPlayer
+        Dim WMP As WMPLib.WindowsMediaPlayer = GetInfoPlayer
 
         ' An empty value changes nothing. This includes a cancelled InputBox, which returns "".
         ' The list is still redrawn.

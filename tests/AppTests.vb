@@ -37,7 +37,7 @@ Public Class AppTests
 
     <Fact>
     Public Sub MiniBarDrivesThePlayerAndRestores()
-        NewHome()
+        NewHome("YP2MINILEFT=300")
         Dim F As frmMain = StartMain()
         Try
             Dim Mini As frmMini = GetMember(F, "Mini")
@@ -45,6 +45,7 @@ Public Class AppTests
             F.cmdPlay.PerformClick()
             F.cmdMinimise.PerformClick()
             Assert.True(Mini.Visible AndAlso Not F.Visible)
+            Assert.Equal(300, Mini.Left)
             Assert.True(WaitFor(Function() Mini.lblTrack.Text = "01 Alpha (0:03)" AndAlso Mini.lblTime.Text Like "0:0#"))
             Raise(Mini.imgNext, "OnClick", EventArgs.Empty)
             Assert.True(WaitFor(Function() Mini.lblTrack.Text.StartsWith("02 Beta"), 1))

@@ -81,6 +81,15 @@ Public Class FileOpTests
             Assert.False(File.Exists(Music & "03 Gamma.wav"))
             Assert.Equal(1, TrackRows(F).Length)
             Assert.DoesNotContain("Gamma", PlaylistXml(Home))
+
+            ' A rename onto an existing name fails and changes neither the row nor the playlists.
+            Pick(F, "Renamed.wav")
+            AnswerFileDialog(Music & "Outside.wav")
+            AnswerMessageBox("OK")
+            ContextClick(F, F.tsmRenameFile)
+            Assert.True(File.Exists(Music & "Renamed.wav"))
+            Assert.StartsWith("Renamed.wav|", TrackRows(F)(0))
+            Assert.DoesNotContain("Outside", PlaylistXml(Home))
         Finally
             CloseMain(F)
         End Try
@@ -93,8 +102,11 @@ Public Class FileOpTests
         Try
             Pick(F, "01 Alpha.wav")
             ContextClick(F, F.tsmRenameFromInfo)
+            ' Each rename from tags is kept in Playlist.xml at once.
+            Assert.Contains("<File>Ann - First (1).wav</File>", PlaylistXml(Home))
             Pick(F, "02 Beta.wav")
             ContextClick(F, F.RenameUsingArtistAlbumTrackTitleToolStripMenuItem)
+            Assert.Contains("<File>Bob - Album A 002 - Second.wav</File>", PlaylistXml(Home))
             Pick(F, "03 Gamma.wav")
             ContextClick(F, F.RenameUsingAlbumTrackArtistTitleToolStripMenuItem)
             Pick(F, "Ann - First.wav")
@@ -102,6 +114,7 @@ Public Class FileOpTests
             Dim Expected As String() = {"Album B - 003 - Cat - Third.wav", "Ann - First (1).wav", "Bob - Album A 002 - Second.wav", "Fourth.wav"}
             Assert.Equal(Expected, Directory.GetFiles(MusicFile(Home, "")).Select(Function(N) Path.GetFileName(N)).OrderBy(Function(N) N, StringComparer.Ordinal))
             Assert.Equal(Expected, TrackRows(F).Select(Function(R) R.Split("|"c)(0)).OrderBy(Function(N) N, StringComparer.Ordinal))
+            Assert.Contains("<File>Fourth.wav</File>", PlaylistXml(Home))
         Finally
             CloseMain(F)
         End Try

@@ -10,16 +10,16 @@ Public Class ListTests
     Public Sub TrackListShowsSortsFiltersAndShuffles()
         Dim Home As String = NewHome()
         For i As Integer = 4 To 9
-            MakeTrack(MusicFile(Home, "0" & i & " Extra.wav"), "Dan", "Extra " & i, "Album C", CUInt(i))
+            MakeTrack(MusicFile(Home, "0" & i & " Extra.wav"), "Dan", "Extra " & i, "Album C", CUInt(i), If(i = 4, 1, 3))
         Next
         WritePlaylists(Home, "Mix", "03 Gamma.wav", "01 Alpha.wav")
         IO.File.WriteAllText(IO.Path.Combine(DataFolder(Home), "yPlay2Cache.xml"), "<YPLAYCACHE><ITEM><Title><![CDATA[Cached]]></Title><Artist><![CDATA[Cat]]></Artist><Filename><![CDATA[" &
-                             MusicFile(Home, "03 Gamma.wav") & "]]></Filename><Duration>3</Duration><Rating>7</Rating></ITEM></YPLAYCACHE>")
+                             MusicFile(Home, "03 Gamma.wav") & "]]></Filename><Track>3/12</Track><Duration>3</Duration><Rating>7</Rating></ITEM></YPLAYCACHE>")
         Dim F As frmMain = StartMain()
         Try
             ClickRow(F.ListNew, 1)
             Dim Today As String = Format(Now, "yyyy-MM-dd")
-            Assert.Equal({"03 Gamma.wav|" & Today & "|1 mb|0:03||Cat|Cached|||7", "01 Alpha.wav|" & Today & "|1 mb|0:03|1411|Ann|First|Album A|001|"}, TrackRows(F))
+            Assert.Equal({"03 Gamma.wav|" & Today & "|0.52 mb|0:03||Cat|Cached||3/12|7", "01 Alpha.wav|" & Today & "|0.52 mb|0:03|1411|Ann|First|Album A|001|"}, TrackRows(F))
             ClickHeader(F.ListTracksNew, 5)
             Assert.StartsWith("01 Alpha.wav", TrackRows(F)(0))
             F.ShowUnsortedListToolStripMenuItem.PerformClick()
@@ -27,6 +27,7 @@ Public Class ListTests
 
             ClickRow(F.ListNew, 0)
             Assert.Equal(9, F.ListTracksNew.Count)
+            Assert.Contains(TrackRows(F), Function(R) R.StartsWith("04 Extra.wav|" & Today & "|0.17 mb|0:01|"))
             F.txtFilter.Text = "extra"
             Assert.True(WaitFor(Function() F.ListTracksNew.Count = 6))
             F.cmdClearFilter.PerformClick()
@@ -34,7 +35,7 @@ Public Class ListTests
 
             PressCtrl(F, Keys.A)
             Assert.Equal(9, F.ListTracksNew.SelectedItems.Count)
-            Assert.True(WaitFor(Function() F.ToolTip1.GetToolTip(F.imgAbout) = "About yPlay. Shown: 9mb Selected: 9mb"))
+            Assert.True(WaitFor(Function() F.ToolTip1.GetToolTip(F.imgAbout) = "About yPlay. Shown: 4.33mb Selected: 4.33mb"))
 
             ClickRow(F.ListTracksNew, 4)
             F.cmdPlay.PerformClick()
@@ -51,6 +52,20 @@ Public Class ListTests
             Assert.Equal(Before(4), Shuffled(0))
             Assert.NotEqual(Before.Where(Function(R, i) i <> 4), Shuffled.Skip(1))
             Assert.Equal(Before.OrderBy(Function(R) R), Shuffled.OrderBy(Function(R) R))
+            ' Every remaining row can be drawn, so the last row does not always land first.
+            Dim LastStaysFirst As Boolean = True
+            For N As Integer = 1 To 4
+                If N > 1 Then Pump(1100)
+                Dim LastRow As String = TrackRows(F).Last
+                modSubs.RandomiseListview(F.ListTracksNew)
+                LastStaysFirst = TrackRows(F)(0) = LastRow
+                If Not LastStaysFirst Then Exit For
+            Next
+            Assert.False(LastStaysFirst)
+            Dim Plain As New ListView
+            Plain.Items.AddRange(Enumerable.Range(0, 1000).Select(Function(I) New ListViewItem(CStr(I))).ToArray)
+            modSubs.RandomiseListview(Plain)
+            Assert.NotEqual("999", Plain.Items(0).Text)
         Finally
             CloseMain(F)
         End Try

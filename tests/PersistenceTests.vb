@@ -61,6 +61,8 @@ Public Class PersistenceTests
             Assert.True(WaitFor(Function() P.playState = WMPLib.WMPPlayState.wmppsPlaying))
             P.controls.currentPosition = 2.2
             F.tsmSetBookmark.PerformClick()
+            P.controls.currentPosition = 12.2
+            F.tsmSetBookmark.PerformClick()
         Finally
             CloseMain(F)
         End Try
@@ -70,15 +72,17 @@ Public Class PersistenceTests
             Dim BM As frmBookmarks = GetMember(F, "fBM")
             F.cmdPlay.PerformClick()
             Assert.True(WaitFor(Function() P.playState = WMPLib.WMPPlayState.wmppsPlaying))
-            Assert.Equal({"0:02"}, BM.lstBM.Items.Cast(Of String).ToArray)
+            Assert.Equal({"0:02", "0:12"}, BM.lstBM.Items.Cast(Of String).ToArray)
+            F.tsmNextBookmark.PerformClick()
+            Assert.InRange(P.controls.currentPosition, 12.0, 12.5)
             F.tsmNextBookmark.PerformClick()
             Assert.InRange(P.controls.currentPosition, 2.0, 2.5)
             F.tsmListBookmarks.PerformClick()
             Assert.True(BM.Visible)
             AnswerMessageBox("Yes")
             BM.cmdDelete.PerformClick()
-            Assert.Empty(BM.lstBM.Items)
-            Assert.Contains("Long.wav_count=0", IO.File.ReadAllText(Ini))
+            Assert.Equal({"0:12"}, BM.lstBM.Items.Cast(Of String).ToArray)
+            Assert.Contains("Long.wav_count=1", IO.File.ReadAllText(Ini))
         Finally
             CloseMain(F)
         End Try
@@ -101,6 +105,19 @@ Public Class PersistenceTests
                                            End Sub)
             F.ImportYPlay1PlaylistsToolStripMenuItem.PerformClick()
             Assert.Equal(Expected, PlaylistRows(F))
+            ' The old playlists' own edits find the songs they loaded, and a song that ends one
+            ' playlist and starts a later one is saved in both.
+            Dim Old1 As New clsPlayListsOld
+            Old1.LoadPL(IO.Path.Combine(Old, "playlist.txt"))
+            Old1.AddToPL(1, MusicFile(Home, "03 Gamma.wav"))
+            Old1.RemoveFromPL(1, "02 Beta.wav")
+            Assert.Equal({MusicFile(Home, "03 Gamma.wav")}, Old1.PL(1).Cast(Of String))
+            Old1.AddToPL(1, "04 Delta.wav")
+            Old1.AddToPL(3, "04 Delta.wav")
+            Old1.SavePL()
+            Assert.Contains("3:04 Delta.wav", IO.File.ReadAllText(IO.Path.Combine(DataFolder(Home), "playlist.txt")))
+            ' A playlist file that cannot be written is reported.
+            Assert.False(New clsPlaylists().Save(Old))
         Finally
             CloseMain(F)
         End Try

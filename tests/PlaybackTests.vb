@@ -18,6 +18,12 @@ Public Class PlaybackTests
             Assert.Equal(WMPLib.WMPPlayState.wmppsPaused, P.playState)
             F.cmdPause.PerformClick()
             Assert.True(Plays("01 Alpha"))
+            ' Play on a paused track resumes it, whichever row is selected.
+            F.cmdPause.PerformClick()
+            ClickRow(F.ListTracksNew, 1)
+            F.cmdPlay.PerformClick()
+            Assert.True(Plays("01 Alpha"))
+            Assert.Equal("01 Alpha.wav", IO.Path.GetFileName(GetMember(F, "CurrentFile")))
             F.cmdStop.PerformClick()
             Assert.True(WaitFor(Function() P.playState = WMPLib.WMPPlayState.wmppsStopped AndAlso Not F.lblTimer.Visible, 3))
             F.cmdNext.PerformClick()

@@ -88,6 +88,22 @@ Public Class PlaylistTests
             PlaylistMenu(F, 1, F.tsmRenamePL, Sub() AnswerInput(" "))
             PlaylistMenu(F, 1, F.DeletePlaylistToolStripMenuItem, Sub() AnswerMessageBox("No"))
             Assert.Equal({"All tracks|3", "Mix|1"}, PlaylistRows(F))
+
+            ' A missing file found again in a subfolder is matched on its own name, not on a
+            ' look-alike beside it.
+            Dim InSub As String = MusicFile(Home, IO.Path.Combine("Sub", "01 Alpha.wav"))
+            IO.Directory.CreateDirectory(MusicFile(Home, "Sub"))
+            IO.File.Move(MusicFile(Home, "01 Alpha.wav"), InSub)
+            MakeTrack(MusicFile(Home, "Alpha Ray.wav"), "Ray", "Alpha", "Album R", 1)
+            PlaylistMenu(F, 1, F.tsmLocateMissing, Sub() AnswerMessageBox("Yes"))
+            Assert.Equal({InSub}, TrackFiles(F))
+            ' A playlist on a folder inside the music folder keys its files as the others do.
+            Dim OnSub As New clsPlaylist With {.IsVirtual = True, .VirtualFolder = MusicFile(Home, "Sub")}
+            OnSub.CheckVirtual()
+            Assert.True(OnSub.ContainsFile(InSub))
+            OnSub.AddFile(MusicFile(Home, "02 Beta.wav"))
+            OnSub.InsertFile(MusicFile(Home, "02 Beta.wav"), InSub)
+            Assert.Equal({"02 Beta.wav", IO.Path.Combine("Sub", "01 Alpha.wav")}, OnSub.Filenames.Cast(Of String))
         Finally
             CloseMain(F)
         End Try

@@ -13,8 +13,8 @@ Public Class StartTests
             Dim Rows As String() = TrackRows(F)
             Assert.Equal(3, Rows.Length)
             Dim Today As String = Format(Now, "yyyy-MM-dd")
-            Assert.StartsWith("01 Alpha.wav|" & Today & "|1 mb|", Rows(0))
-            Assert.StartsWith("03 Gamma.wav|" & Today & "|1 mb|", Rows(2))
+            Assert.StartsWith("01 Alpha.wav|" & Today & "|0.52 mb|", Rows(0))
+            Assert.StartsWith("03 Gamma.wav|" & Today & "|0.52 mb|", Rows(2))
         Finally
             CloseMain(F)
         End Try

@@ -55,6 +55,14 @@ Public Class TagTests
                                                  Press("Title", E.cmdSet, "Fourth")
                                                  Press("Album", E.cmdClear, Nothing)
                                                  Press("Title", E.cmdRevert, Nothing)
+                                                 ' Two edits queued without waiting are both written before Save returns.
+                                                 For Each Edit As String() In {New String() {"Album", "Queued"}, New String() {"Genre", "Jazz"}}
+                                                     E.ListView1.SelectedItems.Clear()
+                                                     E.ListView1.Items(Edit(0)).Focused = True
+                                                     E.ListView1.Items(Edit(0)).Selected = True
+                                                     E.txtValue.Text = Edit(1)
+                                                     E.cmdSet.PerformClick()
+                                                 Next
                                              Finally
                                                  E.cmdSave.PerformClick()
                                              End Try
@@ -67,7 +75,9 @@ Public Class TagTests
             Assert.Contains("Album=Album B", Listed)
             Assert.Contains("WM/TrackNumber=3", Listed)
             Assert.Equal({"Fourth/Album B", "Fourth/", "Third/"}, Seen)
-            Assert.EndsWith("|Cat|Third||003|", TrackRows(F)(2))
+            Dim Saved As TagLib.Tag = ReadTag(Path)
+            Assert.Equal("Queued/Jazz", Saved.Album & "/" & Saved.FirstGenre)
+            Assert.EndsWith("|Cat|Third|Queued|003|", TrackRows(F)(2))
         Finally
             CloseMain(F)
         End Try

@@ -43,8 +43,7 @@ Friend Module TestEnv
     End Function
 
     ''' <summary>
-    ''' A three-second stereo WAV of silence (over half a megabyte, which the track list needs to
-    ''' show a size), tagged through TagLibSharp.
+    ''' A stereo WAV of silence, three seconds unless told otherwise, tagged through TagLibSharp.
     ''' </summary>
     Friend Sub MakeTrack(Path As String, Artist As String, Title As String, Album As String, Track As UInteger, Optional Seconds As Integer = 3)
         Dim DataBytes As Integer = 44100 * 4 * Seconds
