@@ -85,7 +85,8 @@ Public Class clsCache
         build.Append("</YPLAYCACHE>")
 
         strData = build.ToString
-        cFile.WriteUnicodeForced(Path.Combine(DATAPATH, CacheFile), strData)
+        ' A failed write returns False.
+        If Not cFile.WriteUnicodeForced(Path.Combine(DATAPATH, CacheFile), strData) Then Exit Function
 
 Exit_Function:
         Save = True
