@@ -1,6 +1,6 @@
 ''' <summary>
-''' Jobs 2, 12, 13, 14, 16 and 17: the command line, the mini bar, Settings, the tray icon, the
-''' About box and quitting. What ends the program runs in a child process.
+''' The command line, the mini bar, Settings, the tray icon, the About box and quitting. What
+''' ends the program runs in a child process.
 ''' </summary>
 Public Class AppTests
 

@@ -1,6 +1,6 @@
 ''' <summary>
-''' Job 8, ratings, and job 10, the file operations of the track list's menu, each followed into
-''' the files on disk, the track list and Playlist.xml.
+''' Ratings and the file operations of the track list's menu, each followed into the files on
+''' disk, the track list and Playlist.xml.
 ''' </summary>
 Public Class FileOpTests
 

@@ -1,7 +1,7 @@
 Imports LibLorbetoControls.CustomControls
 
 ''' <summary>
-''' Jobs 5 and 6: the track list (columns, sort, filter, select all, shuffle, megabytes) and
+''' The track list (columns, sort, filter, select all, shuffle, megabytes) and
 ''' editing it (add files, clear, M3U out, files and M3U dropped from a file manager).
 ''' </summary>
 Public Class ListTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 3 and 4, playback and the position and volume controls, driven through the main form.
+''' Playback and the position and volume controls, driven through the main form.
 ''' </summary>
 Public Class PlaybackTests
 

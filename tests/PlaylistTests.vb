@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 7: the playlists, made, edited and reordered through their menu and by dragging, kept in
+''' The playlists, made, edited and reordered through their menu and by dragging, kept in
 ''' Playlist.xml over a restart.
 ''' </summary>
 Public Class PlaylistTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 1, the start: settings restored, "All tracks" lists the music folder, and a second start
+''' The start: settings restored, "All tracks" lists the music folder, and a second start
 ''' hands its file to the running player.
 ''' </summary>
 Public Class StartTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 9, tags: the columns read from the files, Set Album to... and Set Artist to... for the
+''' Tags: the columns read from the files, Set Album to... and Set Artist to... for the
 ''' selection, and the Edit details dialog, each written into the files.
 ''' </summary>
 Public Class TagTests
