@@ -10,9 +10,9 @@ Imports LibLorbetoWin.Globals
 ''' </summary>
 Class clsPlayListsOld
     Public Const mvarMAX_PL As Integer = 100
-    Private Playlists(100) As Collection
-    Private UseFolderForPL(100) As Boolean
-    Private FolderName(100) As String
+    Private Playlists(mvarMAX_PL) As Collection
+    Private UseFolderForPL(mvarMAX_PL) As Boolean
+    Private FolderName(mvarMAX_PL) As String
 
     Public ReadOnly Property MAX_PL As Integer
         'DEPRECATED: COLLECTION

@@ -599,9 +599,8 @@ Partial Friend Class frmMain
             BlinkCount = 0
         End If
 
-        ' WMPLib play states 3 and 2 are Playing and Paused, so the time display updates only
-        ' while a track is loaded.
-        If Player.playState = 3 Or Player.playState = 2 Then
+        ' The time display updates only while a track is loaded, playing or paused.
+        If Player.playState = WMPLib.WMPPlayState.wmppsPlaying Or Player.playState = WMPLib.WMPPlayState.wmppsPaused Then
             ShowTime(Player.controls.currentPosition, True)
         End If
         If PlayNextTrack = True Then

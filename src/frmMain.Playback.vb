@@ -199,10 +199,10 @@ Partial Class frmMain
     End Sub
 
     Private Sub imgNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
-        ' Pending window messages are processed before and after the 125 ms pause, so the form
+        ' Pending window messages are processed before and after the ButtonDelay pause, so the form
         ' keeps painting while it waits.
         System.Windows.Forms.Application.DoEvents()
-        cDelay.Sleep(125)
+        cDelay.Sleep(ButtonDelay)
         System.Windows.Forms.Application.DoEvents()
         NextTrack()
     End Sub

@@ -510,7 +510,7 @@ L0:
         Dim sRecursive As Boolean
 
         Dim NewRecursive As Boolean
-        cDelay.Sleep(125)
+        cDelay.Sleep(ButtonDelay)
         Application.DoEvents()
         ' Read before the dialog so the value can be compared after it closes.
         sRecursive = cSettings.sGet("Recursive", False)

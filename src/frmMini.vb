@@ -222,11 +222,11 @@ Friend Class frmMini
 
     Private Sub ShowPress(Img As PictureBox)
 
-        ' DoEvents lets the border paint before the 125 ms sleep, which blocks the UI thread. The
-        ' second DoEvents paints its removal.
+        ' DoEvents lets the border paint before the ButtonDelay sleep, which blocks the UI thread.
+        ' The second DoEvents paints its removal.
         Img.BorderStyle = BorderStyle.FixedSingle
         Application.DoEvents()
-        cDelay.Sleep(125)
+        cDelay.Sleep(ButtonDelay)
         Img.BorderStyle = BorderStyle.None
         Application.DoEvents()
 
