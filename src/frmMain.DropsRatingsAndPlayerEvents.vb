@@ -146,7 +146,7 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Private Sub ListControl1_Load(sender As Object, e As EventArgs) Handles ListNew.Load
+    Private Sub ListNew_Load(sender As Object, e As EventArgs) Handles ListNew.Load
 
     End Sub
 
@@ -343,27 +343,24 @@ Partial Friend Class frmMain
         'Get a reference to the Listcontrol on the form
         Dim ThisList As SJList = ListNew
 
-        Dim PL1 As SJList
-
         Try
             Dim p As Point = ThisList.PointToClient(Cursor.Position)
             ThisList.GetItemAt(p.Y)
 
-            PL1 = New SJList
-            PL1 = DirectCast(e.Data.GetData(PL1.GetType), SJList)
+            Dim SourceList As SJList = DirectCast(e.Data.GetData(GetType(SJList)), SJList)
 
             ' The dragged rows are copied here, before DeselectAll below, because when the source
             ' is ListNew itself its selection would otherwise be cleared before the rows are read.
             Dim DragRows As New clsGridRows
-            For Each R As clsRow In PL1.SelectedRows
+            For Each R As clsRow In SourceList.SelectedRows
                 DragRows.Add(R, "", Nothing, Nothing)
             Next
 
             ' The source list decides the operation: rows from ListNew mean Move (reorder
             ' playlists), and rows from ListTracksNew mean Copy (add tracks to a playlist).
-            If PL1.Equals(ListNew) Then
+            If SourceList.Equals(ListNew) Then
                 e.Effect = DragDropEffects.Move
-            ElseIf PL1.Equals(ListTracksNew) Then
+            ElseIf SourceList.Equals(ListTracksNew) Then
                 e.Effect = DragDropEffects.Copy
             End If
             ThisList.DeselectAll(False)
@@ -451,8 +448,8 @@ Partial Friend Class frmMain
             ' The source list is redrawn as well when it is not the target, so both show the
             ' cleared selection.
             ThisList.DrawGrid()
-            If PL1.Equals(ThisList) = False Then
-                PL1.DrawGrid()
+            If SourceList.Equals(ThisList) = False Then
+                SourceList.DrawGrid()
             End If
 
         Catch ex As Exception
@@ -674,16 +671,14 @@ Partial Friend Class frmMain
     Private Sub UpdateSelectedID3(Field As String, Value As String)
         Dim song As WMPLib.IWMPMedia
         Dim Fullname As String
-        ' A separate player instance is used only to open media objects for tag editing, apart
-        ' from the playing Player.
-        Dim WMP As WMPLib.WindowsMediaPlayer = GetInfoPlayer
 
         ' An empty value changes nothing. This includes a cancelled InputBox, which returns "".
         ' The list is still redrawn.
         If Value.Length > 0 Then
             For Each ListRow As clsRow In ListTracksNew.SelectedRows
                 Fullname = ListRow.Tag
-                song = WMP.newMedia(Fullname)
+                ' GetInfoPlayer, not the playing Player, opens the media for tag editing.
+                song = GetInfoPlayer.newMedia(Fullname)
                 ' Each file is tagged separately and the cache is refreshed from the edited media,
                 ' so a failure on one row leaves the others updated.
                 Try

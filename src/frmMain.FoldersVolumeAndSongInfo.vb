@@ -227,7 +227,7 @@ Partial Class frmMain
     End Sub
 
     Private Sub TimerUpdate_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TimerUpdate.Tick
-        On Error GoTo err_
+        On Error GoTo ErrHand
 
         ' The timer turns itself off first, so the update check runs at most once per enabling.
         TimerUpdate.Enabled = False
@@ -242,7 +242,7 @@ Partial Class frmMain
         End If
 
         Exit Sub
-err_:
+ErrHand:
         Globals.cLog.AddAction(Err.Description, System.Reflection.MethodInfo.GetCurrentMethod)
         ' Execution carries on at the statement after the one that failed.
         Resume Next
@@ -364,9 +364,7 @@ err_:
     End Sub
 
     Private Function GetSongInfo(ByVal FileName As String) As clsSongInfo
-        Dim S As New clsSongInfo
-        Dim l As WMPLib.IWMPMedia = (GetInfoPlayer.newMedia(FileName))
-        Return GetSongInfo(l)
+        Return GetSongInfo(GetInfoPlayer.newMedia(FileName))
     End Function
 
     Private Function GetSongInfo(ByVal InfoMedia As WMPLib.IWMPMedia) As clsSongInfo
@@ -466,8 +464,7 @@ err_:
         If S.FileSize = 0 AndAlso Globals.cFile.FileExists(Filename) Then
             Fm = New LibLorbeto.clsFileType(Filename)
             ' Megabytes with their decimals, so only an empty file counts as missing.
-            Dim iM As Double = Fm.lFileSize / 1024000
-            S.FileSize = iM
+            S.FileSize = Fm.lFileSize / 1024000
             S.FileDate = Fm.dFileModDate
             Globals.cDelay.RegularDoEvents()
         End If

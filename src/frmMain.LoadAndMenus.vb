@@ -15,8 +15,8 @@ Partial Class frmMain
         Dim listWidth As Integer
         Dim sCur As String
         Dim s As String
-        Dim itmx As Integer
-        Dim ipos As Integer
+        Dim Pos As Integer
+        Dim SpacePos As Integer
         Dim arr As String()
 
         'Check for location of settings file
@@ -169,7 +169,6 @@ Partial Class frmMain
                     ExitAfterPlay = True
                     sCur = Replace(sCur, s, "", , , CompareMethod.Text)
                 End If
-                s = "--exit"
                 If InStr(sCur, "--hide", CompareMethod.Text) > 0 Then
                     StartInSysTray = True
                     sCur = Replace(sCur, "--hide", "", , , CompareMethod.Text)
@@ -177,49 +176,49 @@ Partial Class frmMain
 
 
                 s = "--start="
-                itmx = InStr(sCur, s, CompareMethod.Text)
-                If itmx > 0 Then
-                    ipos = InStr(itmx, sCur, " ")
-                    If ipos = 0 Then ipos = Len(sCur)
-                    itmx = itmx + Len(s)
-                    ' Worked example: for sCur = --start=12.5 "a.mp3", itmx is 1, the first space
+                Pos = InStr(sCur, s, CompareMethod.Text)
+                If Pos > 0 Then
+                    SpacePos = InStr(Pos, sCur, " ")
+                    If SpacePos = 0 Then SpacePos = Len(sCur)
+                    Pos = Pos + Len(s)
+                    ' Worked example: for sCur = --start=12.5 "a.mp3", Pos is 1, the first space
                     ' is at 13, and the value starts at 9, so Mid takes 5 characters, "12.5 ".
-                    ' When the option is last and has no space after it, ipos becomes Len(sCur),
-                    ' so Mid reads to the end. A value that will not convert to Double throws, and
-                    ' the Catch below skips every option parsed after it.
-                    StartAtSeconds = Mid(sCur, itmx, ipos - itmx + 1)
+                    ' When the option is last and has no space after it, SpacePos becomes
+                    ' Len(sCur), so Mid reads to the end. A value that will not convert to Double
+                    ' throws, and the Catch below skips every option parsed after it.
+                    StartAtSeconds = Mid(sCur, Pos, SpacePos - Pos + 1)
                     ' Each option is cut out of sCur so that only file names are left for the
                     ' split below.
                     sCur = Replace(sCur, s & StartAtSeconds.ToString, "", , , CompareMethod.Text)
                 End If
 
                 s = "--duration="
-                itmx = InStr(sCur, s, CompareMethod.Text)
-                If itmx > 0 Then
-                    ipos = InStr(itmx, sCur, " ")
-                    If ipos = 0 Then ipos = Len(sCur)
-                    itmx = itmx + Len(s)
-                    PlayForSeconds = Mid(sCur, itmx, ipos - itmx + 1)
+                Pos = InStr(sCur, s, CompareMethod.Text)
+                If Pos > 0 Then
+                    SpacePos = InStr(Pos, sCur, " ")
+                    If SpacePos = 0 Then SpacePos = Len(sCur)
+                    Pos = Pos + Len(s)
+                    PlayForSeconds = Mid(sCur, Pos, SpacePos - Pos + 1)
                     sCur = Replace(sCur, s & PlayForSeconds.ToString, "", , , CompareMethod.Text)
                 End If
 
                 s = "--fadein="
-                itmx = InStr(sCur, s, CompareMethod.Text)
-                If itmx > 0 Then
-                    ipos = InStr(itmx, sCur, " ")
-                    If ipos = 0 Then ipos = Len(sCur)
-                    itmx = itmx + Len(s)
-                    FadeInSeconds = Mid(sCur, itmx, ipos - itmx + 1)
+                Pos = InStr(sCur, s, CompareMethod.Text)
+                If Pos > 0 Then
+                    SpacePos = InStr(Pos, sCur, " ")
+                    If SpacePos = 0 Then SpacePos = Len(sCur)
+                    Pos = Pos + Len(s)
+                    FadeInSeconds = Mid(sCur, Pos, SpacePos - Pos + 1)
                     sCur = Replace(sCur, s & FadeInSeconds.ToString, "", , , CompareMethod.Text)
                 End If
 
                 s = "--fadeout="
-                itmx = InStr(sCur, s, CompareMethod.Text)
-                If itmx > 0 Then
-                    ipos = InStr(itmx, sCur, " ")
-                    If ipos = 0 Then ipos = Len(sCur)
-                    itmx = itmx + Len(s)
-                    FadeOutSeconds = Mid(sCur, itmx, ipos - itmx + 1)
+                Pos = InStr(sCur, s, CompareMethod.Text)
+                If Pos > 0 Then
+                    SpacePos = InStr(Pos, sCur, " ")
+                    If SpacePos = 0 Then SpacePos = Len(sCur)
+                    Pos = Pos + Len(s)
+                    FadeOutSeconds = Mid(sCur, Pos, SpacePos - Pos + 1)
                     sCur = Replace(sCur, s & FadeOutSeconds.ToString, "", , , CompareMethod.Text)
                 End If
 
@@ -466,7 +465,6 @@ Partial Class frmMain
             CurrentFile = ListTracksNew.Items(0).Tag
             Play()
             Exit Sub
-            Resume Next
         End If
 ErrHand:
     End Sub
@@ -487,7 +485,7 @@ ErrHand:
         RemoveSelectedFromPlaylist()
     End Sub
 
-    Public Sub mnuee_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tsmRandomise.Click
+    Public Sub mnuRandomise_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tsmRandomise.Click
         RandomiseListNew()
     End Sub
 

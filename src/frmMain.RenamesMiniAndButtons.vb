@@ -11,7 +11,7 @@ Partial Class frmMain
     ''' any error it logs and returns Nothing.
     ''' </summary>
     Private Function WhichItemClicked(sender As Object) As ListViewItem
-        On Error GoTo L0
+        On Error GoTo ErrHand
         If TypeOf sender Is ToolStripMenuItem Then
             Dim tsmi As ToolStripMenuItem = sender
             Dim cms As ContextMenuStrip = tsmi.Owner
@@ -26,7 +26,7 @@ Partial Class frmMain
         End If
         WhichItemClicked = Nothing
         Exit Function
-L0:
+ErrHand:
         cLog.AddAction(Err.Description, System.Reflection.MethodInfo.GetCurrentMethod)
         Resume Next
     End Function
@@ -342,7 +342,7 @@ L0:
 
         End If
 
-        Return (BestMatch)
+        Return BestMatch
 
     End Function
 
@@ -507,19 +507,19 @@ L0:
     End Sub
 
     Private Sub ShowSettings()
-        Dim sRecursive As Boolean
+        Dim OldRecursive As Boolean
 
         Dim NewRecursive As Boolean
         cDelay.Sleep(ButtonDelay)
         Application.DoEvents()
         ' Read before the dialog so the value can be compared after it closes.
-        sRecursive = cSettings.sGet("Recursive", False)
+        OldRecursive = cSettings.sGet("Recursive", False)
         fSettings.ShowDialog()
         SetSkin(cSettings.sGet("SelectedSkin", 1))
         NewRecursive = cSettings.sGet("Recursive", False)
         ' Playlists are refilled only when the music folder or the recursive setting changed, and
         ' only if a music folder is set.
-        If MusicFolder <> "" AndAlso (MusicFolder <> cSettings.sGet("MusicPath", "") Or NewRecursive <> sRecursive) Then FillPlaylists() : DisplayPLByID(PlayListID)
+        If MusicFolder <> "" AndAlso (MusicFolder <> cSettings.sGet("MusicPath", "") Or NewRecursive <> OldRecursive) Then FillPlaylists() : DisplayPLByID(PlayListID)
         Application.DoEvents()
         cLang.TranslateForm(Me)
 
@@ -558,8 +558,8 @@ L0:
         If ListNew.SelectedItems.Count = 0 Then Exit Sub
         ' Only the playlist entries are removed, by row Key. Music files stay on disk.
         If MsgBox("Are you sure you want to remove the selected playlist(s)? " & "(Will not delete files)", MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
-        For Each strID As LibLorbetoControls.CustomControls.clsRow In ListNew.SelectedItems
-            cPlaylists.RemovePL(strID.Key)
+        For Each Row As LibLorbetoControls.CustomControls.clsRow In ListNew.SelectedItems
+            cPlaylists.RemovePL(Row.Key)
 
         Next
         cPlaylists.Save()

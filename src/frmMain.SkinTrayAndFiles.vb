@@ -162,7 +162,6 @@ Partial Friend Class frmMain
 
     Private Sub ClickedPlay()
 
-        Dim v As Object
         Dim lPlayState As WMPLib.WMPPlayState = Player.playState
         Try
 
@@ -182,7 +181,7 @@ Partial Friend Class frmMain
                 End If
 
                 If CurrentFile = "" Then
-                    v = MsgBox("Please specify your music folder, or drag and drop one or more audio files into the files window (below)")
+                    MsgBox("Please specify your music folder, or drag and drop one or more audio files into the files window (below)")
                 Else
                     Play()
                 End If
@@ -372,28 +371,28 @@ Partial Friend Class frmMain
 
         On Error GoTo ErrHandler
 
-        Dim outFileold As String
-        Dim outFileWasher As String
+        Dim OldFilename As String
+        Dim NewFilename As String
         If ListTracksNew.FocusedItem Is Nothing Then Exit Sub
-        outFileold = ListTracksNew.FocusedItem.Tag
-        outFileWasher = ListTracksNew.FocusedItem.Tag
-        outFileWasher = cFileSel.GetOutputFilename("Enter the new filename", cFile.PathOnly(outFileWasher), outFileWasher, "*." & cFile.ExtOnly(outFileWasher))
-        If outFileWasher = "" Then Exit Sub
+        OldFilename = ListTracksNew.FocusedItem.Tag
+        NewFilename = ListTracksNew.FocusedItem.Tag
+        NewFilename = cFileSel.GetOutputFilename("Enter the new filename", cFile.PathOnly(NewFilename), NewFilename, "*." & cFile.ExtOnly(NewFilename))
+        If NewFilename = "" Then Exit Sub
         ' The rename runs only when the chosen name differs from the old one, compared with
         ' StringsEqual.
-        If Not cText.StringsEqual(outFileWasher, outFileold) Then
-            Rename(outFileold, outFileWasher)
+        If Not cText.StringsEqual(NewFilename, OldFilename) Then
+            Rename(OldFilename, NewFilename)
             'Find out if it is the currently playing file, if so update the information
-            If CurrentFile = outFileold Then CurrentFile = outFileWasher
-            cPlaylists.DoRename(outFileold, outFileWasher)
+            If CurrentFile = OldFilename Then CurrentFile = NewFilename
+            cPlaylists.DoRename(OldFilename, NewFilename)
             cPlaylists.Save()
             ' only needed to update list
             FillPlaylists()
-            ListTracksNew.FocusedItem.Text = cFile.FileOnly(outFileWasher)
+            ListTracksNew.FocusedItem.Text = cFile.FileOnly(NewFilename)
             ' Rows are looked up by key elsewhere, by path lookup and by DeleteRowByKey. Key and
             ' Tag must both change, or later lookups miss the row.
-            ListTracksNew.FocusedItem.Key = outFileWasher
-            ListTracksNew.FocusedItem.Tag = outFileWasher
+            ListTracksNew.FocusedItem.Key = NewFilename
+            ListTracksNew.FocusedItem.Tag = NewFilename
             ListTracksNew.RedrawBody()
         End If
 
@@ -591,7 +590,6 @@ ErrHandler:
             If Not ListTracksNew.FocusedRow Is Nothing Then
 
                 Dim sFilename As String = FocusedFilename()
-                Dim ttlFileNo As Integer
                 If cFile.FileExists(sFilename) Then
 
                     Dim Response As MsgBoxResult = MsgBox("Are you sure you want to delete this file?", MsgBoxStyle.YesNo)
@@ -608,7 +606,6 @@ ErrHandler:
                         Dim oPL As clsPlaylist
                         ' Every playlist is checked, because the same file can appear in several.
                         For Each oPL In cPlaylists
-                            ttlFileNo = oPL.Count()
                             oPL.RemoveFile(sFilename)
                         Next
 

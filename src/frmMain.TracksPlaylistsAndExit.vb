@@ -301,9 +301,9 @@ Partial Friend Class frmMain
                     Dim row As New LibLorbetoControls.CustomControls.clsRow()
                     ' The row shows only the file name, while Key and Tag hold the full path that
                     ' GetTrackFilename returns for playback.
-                    row.Text = (cFile.FileOnly(Filename))
-                    row.Key = (Filename)
-                    row.Tag = (Filename)
+                    row.Text = cFile.FileOnly(Filename)
+                    row.Key = Filename
+                    row.Tag = Filename
                     ' Two empty cells are added so every row has the same number of columns.
                     row.Cells.Add(New LibLorbetoControls.CustomControls.clsCell(), "", Nothing, Nothing)
                     row.Cells.Add(New LibLorbetoControls.CustomControls.clsCell(), "", Nothing, Nothing)
@@ -386,8 +386,8 @@ Partial Friend Class frmMain
             ' listed.
             Try
                 row = New LibLorbetoControls.CustomControls.clsRow()
-                row.Key = (p.ID.ToString)
-                row.Tag = (p.ID.ToString)
+                row.Key = p.ID.ToString
+                row.Tag = p.ID.ToString
                 row.AddCell(p.Title)
                 ' An empty playlist shows "-" instead of 0.
                 If p.Count = 0 Then
@@ -456,7 +456,7 @@ Partial Friend Class frmMain
 
     Private Sub DisplayPLByID(ID As String)
         Dim PrevFilename As String = ""
-        On Error GoTo Err_Renamed
+        On Error GoTo ErrHand
 
         PlayListID = ID
 
@@ -487,7 +487,7 @@ Partial Friend Class frmMain
         Exit Sub
 
 
-Err_Renamed:
+ErrHand:
         cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod())
         Resume Next
     End Sub
@@ -550,7 +550,7 @@ Err_Renamed:
     Private Sub ExitProg()
         ' If a step fails, its error number is logged and Resume Next carries on, so one failed
         ' save does not stop the later saves or the program from ending.
-        On Error GoTo Err_Renamed
+        On Error GoTo ErrHand
         StopReadingSongInfo = True
         cLog.LogEvent("Beginning shutdown")
         cSettingsW.StoreWindowSettings("YP2Main", Me)
@@ -592,7 +592,7 @@ Err_Renamed:
         End If
         End
         Exit Sub
-Err_Renamed:
+ErrHand:
         cLog.LogEvent("Error " & Err.Number & " in ExitProg")
         Resume Next
     End Sub
