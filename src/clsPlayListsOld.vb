@@ -229,7 +229,7 @@ err_PL:
 
     End Sub
 
-    Private Sub Class_Initialize_Renamed()
+    Private Sub CreatePlaylists()
         'DEPRECATED: COLLECTION
         Dim A As Integer
         ' Creates all 101 collections up front, so PL(0) to PL(100) are never Nothing.
@@ -242,7 +242,7 @@ err_PL:
 
     Public Sub New()
         'DEPRECATED: COLLECTION
-        Class_Initialize_Renamed()
+        CreatePlaylists()
     End Sub
 
     Private Sub FillPlaylistFromFolder(PLIdx As Integer, Folder As String)

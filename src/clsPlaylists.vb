@@ -47,9 +47,8 @@ Public Class clsPlaylists
             ' Positions are 1-based. Out of range, it logs and returns a new empty playlist
             ' rather than Nothing.
             If Index <= 0 Or Index > colPL.Count Then
-                Dim ret As New clsPlaylist
                 cLog.AddAction("Playlist index " & Index & " out of range in PlayListByIndex")
-                Return ret
+                Return New clsPlaylist
             End If
             Return colPL.Item(Index)
         End Get

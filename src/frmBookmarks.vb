@@ -73,9 +73,7 @@ Friend Class frmBookmarks
         If lstBM.Items.Count() > 0 Then lstBM.SelectedIndex = 0
     End Sub
     Function BMCount() As Integer
-        Dim result As Integer
-        result = lstBM.Items.Count
-        BMCount = result
+        BMCount = lstBM.Items.Count
     End Function
     Sub AddBookmark(Seconds As Double)
         Dim lastcount As Integer
@@ -143,20 +141,18 @@ Friend Class frmBookmarks
         Next
         cBM.SaveSettings(BookmarkFile)
     End Sub
-    Private Function TextToSeconds(Text_Renamed As String) As Double
+    Private Function TextToSeconds(TimeText As String) As Double
         Dim Temp As Single
-        Dim Result As Double
         ' Up to five characters means "m:ss" or "mm:ss", so "00:" is prefixed to stop TimeValue
         ' reading it as hours; "1:30" gives 90 seconds.
-        If Len(Text_Renamed) <= 5 Then
-            Temp = CSng(TimeValue("00:" & Text_Renamed).ToOADate())
+        If Len(TimeText) <= 5 Then
+            Temp = CSng(TimeValue("00:" & TimeText).ToOADate())
         Else
-            Temp = CSng(TimeValue(Text_Renamed).ToOADate())
+            Temp = CSng(TimeValue(TimeText).ToOADate())
         End If
         ' Only the time-of-day parts are used, so fractions of a second are dropped and values
         ' wrap at 24 hours.
-        Result = Hour(Date.FromOADate(Temp)) * 3600 + Minute(Date.FromOADate(Temp)) * 60 + Second(Date.FromOADate(Temp))
-        TextToSeconds = Result
+        TextToSeconds = Hour(Date.FromOADate(Temp)) * 3600 + Minute(Date.FromOADate(Temp)) * 60 + Second(Date.FromOADate(Temp))
     End Function
     Private Sub lstBM_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lstBM.MouseDown
         If lstBM.SelectedItems.Count > 0 Then

@@ -19,7 +19,7 @@ Public Class frmEditTrack
     End Class
 
 
-    Private Sub frmTrackEditor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmEditTrack_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Turned off before any file is opened, so this player is used only to read and write
         ' tags.
         MP.settings.autoStart = False
@@ -95,7 +95,6 @@ Public Class frmEditTrack
             With Me.Media
                 For X As Integer = 0 To .attributeCount - 1
                     Dim Attr As String = .getAttributeName(X)
-                    Dim AttrValue As String = .getItemInfo(Attr)
                     ' The name check is case-sensitive, so "Id" or "id" names are still listed.
                     If Attr <> "Author" Then
                         If Not Attr.Contains("ID") Then

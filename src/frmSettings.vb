@@ -264,9 +264,7 @@ ErrorHandler:
 
 
     Private Function SpeechAvailable() As Boolean
-        Dim _retval = False
-
-        Return _retval
+        Return False
     End Function
 
     Private Sub cmdBrowseOther_Click(sender As Object, e As EventArgs) Handles cmdBrowseOther.Click

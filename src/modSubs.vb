@@ -10,8 +10,7 @@ Module modSubs
 
             ' The seconds of the day run from 0 to 86399, so CInt cannot overflow.
             Dim rnd As New Random(CInt(Now.TimeOfDay.TotalSeconds))
-            Dim lkpList As New Collection
-            Dim rnds As Integer
+                Dim rnds As Integer
             Dim lines As Integer
             Dim Order As New Collection
             Dim sortList As LibLorbetoControls.CustomControls.clsRow()
@@ -87,7 +86,7 @@ Module modSubs
     End Sub
 
     Public Sub RandomiseListview(Source As ListView, Optional CurrentFile As String = "")
-        On Error GoTo L0
+        On Error GoTo ErrHand
 
 
         If Source.Items.Count() <= 1 Then Exit Sub
@@ -95,7 +94,6 @@ Module modSubs
         ' This seed changes only once a minute. Two shuffles of the same list within one minute
         ' give the same order.
         Dim rnd As New Random(CInt(Now.TimeOfDay.TotalMinutes))
-        Dim lkpList As New Collection
         Dim rnds As Integer
         Dim lines As Integer
         Dim Order As New Collection
@@ -144,7 +142,7 @@ Module modSubs
         Order.Clear()
 
         Exit Sub
-L0:
+ErrHand:
         Call cLog.AddAction(Err.Description, System.Reflection.MethodBase.GetCurrentMethod())
         ' Resume Next carries on with the statement after the one that failed, so a single error
         ' is logged without ending the shuffle.
@@ -152,9 +150,7 @@ L0:
     End Sub
 
     Public Function BookmarkFile() As String
-        Dim RetVal As String
-        RetVal = DATAPATH & "\bookmarks.ini"
-        Return RetVal
+        Return DATAPATH & "\bookmarks.ini"
     End Function
 
     ''' <summary>
@@ -166,9 +162,9 @@ L0:
         On Error Resume Next
         ' CInt rounds fractional seconds to the nearest whole number rather than truncating them.
         Dim Secs As Integer = CInt(Seconds)
-        Dim Hours As Integer = CInt(Secs \ 3600)
-        Dim Mins As Integer = CInt((Secs \ 60) Mod 60)
-        Dim Sec As Integer = CInt(Secs Mod 60)
+        Dim Hours As Integer = Secs \ 3600
+        Dim Mins As Integer = (Secs \ 60) Mod 60
+        Dim Sec As Integer = Secs Mod 60
 
         If Hours > 0 Then
             RetVal = Format(Hours, "00:") & Format(Mins, "00:") & Format(Sec, "00")
@@ -226,7 +222,7 @@ L0:
 
                     For i = 1 To P1.MAX_PL
 
-                        strPLName = stgs.sGet("PlaylistTitle" & CStr(i), "")
+                        strPLName = stgs.sGet("PlaylistTitle" & i, "")
                         If strPLName <> "" Then
                             ' The title is keyed by the playlist number as text, so it can be
                             ' looked up in the conversion loop below.
@@ -249,7 +245,7 @@ L0:
                             'Title FROM playlist
                             objPL.Title = CStr(lkp(CStr(i)))
                         Else
-                            objPL.Title = "Playlist " & CStr(i)
+                            objPL.Title = "Playlist " & i
                         End If
 
                         If P1.IsFixedFolder(i) Then
