@@ -10,7 +10,7 @@ Module modSubs
 
             ' The seconds of the day run from 0 to 86399, so CInt cannot overflow.
             Dim rnd As New Random(CInt(Now.TimeOfDay.TotalSeconds))
-                Dim rnds As Integer
+            Dim rnds As Integer
             Dim lines As Integer
             Dim Order As New Collection
             Dim sortList As LibLorbetoControls.CustomControls.clsRow()
